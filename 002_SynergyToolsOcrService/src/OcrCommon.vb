@@ -111,15 +111,15 @@ Module OcrCommon
 
     ''' <summary>
     ''' This structure is handed ByRef to native code, so field order and types make up the layout
-    ''' and must stay as they are. whiteList, blackList and DataPath carry 32-bit string addresses,
-    ''' not text.
+    ''' and must stay as they are. whiteList, blackList and DataPath carry pointer-sized string
+    ''' addresses, not text.
     ''' </summary>
     Public Structure PXO_Options
         Public lang As PXO_Language
         Public RegionMode As OCR_RegionMode
-        Public whiteList As Integer
-        Public blackList As Integer
-        Public DataPath As Integer
+        Public whiteList As IntPtr
+        Public blackList As IntPtr
+        Public DataPath As IntPtr
         Public ImageFlags As Integer
         Public raster_dpi As Integer
         Public accMode As Integer
@@ -227,8 +227,8 @@ Module OcrCommon
     End Structure
 
     ''' <summary>
-    ''' Handles and page numbers are 32-bit Integers throughout these declarations, which ties the
-    ''' service to a 32-bit process.
+    ''' Handles and page numbers are 32-bit Integers throughout these declarations; only the string
+    ''' addresses in PXO_Options are pointer-sized.
     ''' </summary>
     Public Declare Function OCR_NewPagelist Lib "ocrtools.dll" (ByRef PageList As Integer) As Integer
     Public Declare Function OCR_AddPage Lib "ocrtools.dll" (PageList As Integer, nPage As Integer) As Integer
@@ -285,12 +285,11 @@ Module OcrCommon
     End Function
 
     ''' <summary>
-    ''' IntPtr.ToInt32 throws OverflowException when the address does not fit in 32 bits, as in a
-    ''' 64-bit process.
+    ''' The address is pointer-sized, so it fits in a 32-bit and in a 64-bit process alike.
     ''' </summary>
-    Public Function VarPtrAny(o As String) As Integer
+    Public Function VarPtrAny(o As String) As IntPtr
         Dim handle As GCHandle = GCHandle.Alloc(o, GCHandleType.Pinned)
-        Dim addr As Integer = handle.AddrOfPinnedObject.ToInt32
+        Dim addr As IntPtr = handle.AddrOfPinnedObject
         handle.Free()
         Return addr
     End Function

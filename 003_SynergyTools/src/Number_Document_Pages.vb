@@ -250,16 +250,49 @@ Public Class Number_Document_Pages
         SelectedFontChanged()
     End Sub
 
+    ''' <summary>
+    ''' The choices are kept under HKCU SOFTWARE\SYNERGY\Tools\ beside the program's other settings;
+    ''' the starting number is not kept.
+    ''' </summary>
     Private Sub LoadSettings()
-
-
+        Dim StrKey As String = "SOFTWARE\SYNERGY\Tools\"
+        Dim StrFont As String = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesFont")
+        If StrFont = "" Then Exit Sub
+        cmbfonts.Text = StrFont
+        cmbfontsize.Text = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesFontSize")
+        Dim StrStyle As String = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesFontStyle")
+        lblbold.BorderStyle = If(StrStyle.Contains("Bold"), Windows.Forms.BorderStyle.FixedSingle, Windows.Forms.BorderStyle.None)
+        lblitalic.BorderStyle = If(StrStyle.Contains("Italic"), Windows.Forms.BorderStyle.FixedSingle, Windows.Forms.BorderStyle.None)
+        lblunderline.BorderStyle = If(StrStyle.Contains("Underline"), Windows.Forms.BorderStyle.FixedSingle, Windows.Forms.BorderStyle.None)
+        cmborientation.Text = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesOrientation")
+        cmbalignment.Text = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesAlignment")
+        txtprefix.Text = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesPrefix")
+        txtsuffix.Text = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesSuffix")
+        MargHorz.Value = CDec(Val(RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesMarginHorz")))
+        MargVert.Value = CDec(Val(RegValue(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesMarginVert")))
+        SelectedFontChanged()
+        SetOrientationAlignment()
+        BolSettingsExist = True
     End Sub
     Private Sub SaveSettings()
-
-
+        Dim StrKey As String = "SOFTWARE\SYNERGY\Tools\"
+        Dim StrStyle As String = ""
+        If lblbold.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then StrStyle = StrStyle & "Bold"
+        If lblitalic.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then StrStyle = StrStyle & "Italic"
+        If lblunderline.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then StrStyle = StrStyle & "Underline"
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesFont", cmbfonts.Text)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesFontSize", cmbfontsize.Text)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesFontStyle", StrStyle)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesOrientation", cmborientation.Text)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesAlignment", cmbalignment.Text)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesPrefix", txtprefix.Text)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesSuffix", txtsuffix.Text)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesMarginHorz", Str(MargHorz.Value))
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, StrKey, "NumberPagesMarginVert", Str(MargVert.Value))
+        BolSettingsExist = True
     End Sub
     Private Sub UpdateSettings()
-
-
+        ' The values are written over in place, so an update is the same write.
+        SaveSettings()
     End Sub
 End Class

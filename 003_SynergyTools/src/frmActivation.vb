@@ -1,6 +1,16 @@
 Imports Synergy_Tools.stcommon
 
 Public Class frmActivation
+    ' frmPlusActivation reuses this form for the Plus licence, under its own values, messages and
+    ' trial date file.
+    Protected StrValuePrefix As String = ""
+    Protected StrProductMessage As String = "SynergyTools"
+    Protected StrTrialDateFile As String = "d.dat"
+
+    Protected Overridable Sub AcceptLicense(ByVal BolAccepted As Boolean)
+        mdlkeycode.LicenseAccepted = BolAccepted
+    End Sub
+
     Private Sub btnactivatenow_Click(sender As System.Object, e As System.EventArgs) Handles btnactivatenow.Click
         Dim machinename As String = System.Environment.MachineName
         If txtregisteredtoname.Text.ToLower.StartsWith("roaming") Then
@@ -13,10 +23,10 @@ Public Class frmActivation
             valid = machinename & System.Environment.UserName.ToLower & txtregisteredtoname.Text & mdlkeycode.StrAuthCode & Trim(txtserialnumber.Text)
             keycode = mdlkeycode.GenerateKeyCode(valid)
             If txtactivationcode.Text = keycode Then
-                stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "KeyCode", txtactivationcode.Text)
-                stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "Serial", Trim(txtserialnumber.Text))
-                stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "RegisteredUser", txtregisteredtoname.Text)
-                mdlkeycode.LicenseAccepted = True
+                stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "KeyCode", txtactivationcode.Text)
+                stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "Serial", Trim(txtserialnumber.Text))
+                stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "RegisteredUser", txtregisteredtoname.Text)
+                AcceptLicense(True)
                 MsgBox("Manual License Accepted")
                 Me.Close()
             Else
@@ -27,15 +37,15 @@ Public Class frmActivation
             Dim ServerCode As String
             With Me
                 ServerCode = ""
-                ServerCode = SendMessage(Trim("SynergyTools|Activation|" & buf))
+                ServerCode = SendMessage(Trim(StrProductMessage & "|Activation|" & buf))
                 txtactivationcode.Text = Replace(ServerCode, vbNewLine, "")
                 valid = machinename & System.Environment.UserName.ToLower & txtregisteredtoname.Text & mdlkeycode.StrAuthCode & Trim(txtserialnumber.Text)
                 keycode = mdlkeycode.GenerateKeyCode(valid)
                 If txtactivationcode.Text = keycode Then
-                    stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "KeyCode", txtactivationcode.Text)
-                    stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "Serial", Trim(txtserialnumber.Text))
-                    stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "RegisteredUser", txtregisteredtoname.Text)
-                    mdlkeycode.LicenseAccepted = True
+                    stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "KeyCode", txtactivationcode.Text)
+                    stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "Serial", Trim(txtserialnumber.Text))
+                    stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "RegisteredUser", txtregisteredtoname.Text)
+                    AcceptLicense(True)
                     MsgBox("Online License Accepted")
                     Me.Close()
                 Else
@@ -89,31 +99,31 @@ Public Class frmActivation
         txtauthorizationcode.Text = mdlkeycode.StrAuthCode
         Dim activation_code As String
         activation_code = ""
-        activation_code = ("" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "KeyCode", ""))
+        activation_code = ("" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "KeyCode", ""))
         If activation_code <> "" Then
             txtactivationcode.Text = activation_code
         End If
 
         Dim serial_number As String
         serial_number = ""
-        serial_number = ("" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "Serial", ""))
+        serial_number = ("" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "Serial", ""))
         If serial_number <> "" Then
             txtserialnumber.Text = serial_number
         End If
 
         Dim registered_user As String
         registered_user = ""
-        registered_user = ("" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "RegisteredUser", ""))
+        registered_user = ("" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "RegisteredUser", ""))
         If registered_user <> "" Then
             txtregisteredtoname.Text = registered_user
         End If
 
-        txttrialname.Text = "" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "TrialName", "")
-        txttrialfirm.Text = "" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "TrialFirm", "")
-        txtemailaddress.Text = "" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "TrialEmail", "")
+        txttrialname.Text = "" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "TrialName", "")
+        txttrialfirm.Text = "" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "TrialFirm", "")
+        txtemailaddress.Text = "" + RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "TrialEmail", "")
 
 
-        Dim fInfo As New System.IO.FileInfo(System.IO.Path.GetDirectoryName(Application.CommonAppDataPath) & "\d.dat")
+        Dim fInfo As New System.IO.FileInfo(System.IO.Path.GetDirectoryName(Application.CommonAppDataPath) & "\" & StrTrialDateFile)
         Dim tDateTime As DateTime = fInfo.LastWriteTime
         tDateTime = tDateTime.AddDays(7)
         Dim trialdayscntr As Integer = 0
@@ -139,16 +149,16 @@ Public Class frmActivation
     End Sub
 
     Private Sub btncontinuetrial_Click(sender As System.Object, e As System.EventArgs) Handles btncontinuetrial.Click
-        stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "TrialName", txttrialname.Text)
-        stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "TrialFirm", txttrialfirm.Text)
-        stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", "TrialEmail", txtemailaddress.Text)
+        stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "TrialName", txttrialname.Text)
+        stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "TrialFirm", txttrialfirm.Text)
+        stcommon.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\" & mdlkeycode.STRPRODUCTGROUPNAME & "\" & mdlkeycode.STRAPPLICATIONNAME & "\", StrValuePrefix & "TrialEmail", txtemailaddress.Text)
         Dim buf As String = System.Environment.MachineName & "|" & System.Environment.UserName.ToLower & "|" & mdlkeycode.StrAuthCode & "|" & txttrialname.Text & "|" & txttrialfirm.Text & "|" & txtemailaddress.Text
-        Dim Trialcode As String = SendMessage("SynergyTools|Trial|" & buf)
+        Dim Trialcode As String = SendMessage(StrProductMessage & "|Trial|" & buf)
         Trialcode = mdlkeycode.FilterCRLF(Trialcode)
         If Trialcode = "Trial" Then
-            mdlkeycode.LicenseAccepted = True
+            AcceptLicense(True)
         Else
-            mdlkeycode.LicenseAccepted = False
+            AcceptLicense(False)
         End If
         Me.Close()
     End Sub

@@ -45,7 +45,7 @@ Module mdlkeycode
                     fmain = New synergytoolsmain
                     Application.Run(fmain)
                 Else
-                    If frmActivation Is Nothing Then
+                    If MyActivationForm Is Nothing Then
                         MyActivationForm = New frmActivation
                     End If
                     Application.Run(MyActivationForm)

@@ -59,9 +59,9 @@ Public Class pastescan
         fiSrcInfo = New System.IO.FileInfo(StrSrcPathFilename)
         strExt = fiSrcInfo.Extension
         StrDstFilePath = StrDstPath & "\" & txtfilename.Text
-        ' This check is case-sensitive: with source extension ".pdf", a typed "Smith" becomes
-        ' "Smith.pdf" but "Smith.PDF" becomes "Smith.PDF.pdf".
-        If StrDstFilePath.EndsWith(strExt) = False Then
+        ' The check ignores case: with source extension ".pdf", a typed "Smith" becomes
+        ' "Smith.pdf" and "Smith.PDF" stays "Smith.PDF".
+        If StrDstFilePath.ToLower.EndsWith(strExt.ToLower) = False Then
             StrDstFilePath = StrDstFilePath & strExt
         End If
         StrDstFilePath = stcommon.PathFilenameExistsIncrement(StrDstFilePath)

@@ -2,27 +2,43 @@ Imports System.Windows.Forms
 Public Class scanspath
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        PickFolder(FolderBrowserDialog1, TextBox1)
+    End Sub
+
+    Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
+        StrScansPath = StorePath(TextBox1.Text, StrScansPath, "ScansPath")
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' defaultpaths and generalsettings pick their folders the same way.
+    ''' </summary>
+    Friend Shared Sub PickFolder(ByVal FolderBrowserDialog1 As FolderBrowserDialog, ByVal TextBox1 As TextBox)
         Dim bsel As System.Windows.Forms.DialogResult = FolderBrowserDialog1.ShowDialog()
         If bsel = Windows.Forms.DialogResult.OK Then
             TextBox1.Text = FolderBrowserDialog1.SelectedPath
         End If
     End Sub
 
-    Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
-        ' A folder that does not exist leaves StrScansPath unchanged. That earlier value is then
+    ''' <summary>
+    ''' Returns the path to keep and writes it under the value name; defaultpaths and
+    ''' generalsettings store their folders by the same rule.
+    ''' </summary>
+    Friend Shared Function StorePath(ByVal StrFolder As String, ByVal StrPath As String, ByVal StrValueName As String) As String
+        ' A folder that does not exist leaves StrPath unchanged. That earlier value is then
         ' written back.
-        If IO.Directory.Exists(TextBox1.Text) Then
-            StrScansPath = TextBox1.Text
+        If IO.Directory.Exists(StrFolder) Then
+            StrPath = StrFolder
             ' The path is always stored with a trailing backslash, so C:\Scans becomes C:\Scans\.
-            If Not StrScansPath.EndsWith("\") Then
-                StrScansPath = StrScansPath & "\"
+            If Not StrPath.EndsWith("\") Then
+                StrPath = StrPath & "\"
             End If
         End If
         ' The path is saved under the current user, so each Windows user keeps their own scans
         ' folder.
-        Dim strresult As String = WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "ScansPath", StrScansPath)
-        Me.Close()
-    End Sub
+        Dim strresult As String = WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", StrValueName, StrPath)
+        Return StrPath
+    End Function
 
     Private Sub btncancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click
         Me.Close()

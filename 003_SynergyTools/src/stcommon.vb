@@ -197,9 +197,8 @@ Module stcommon
     Public Function FilenameExistsIncrement(ByVal StrPathFilenameToCheck As String) As String
         Dim myFi As New FileInfo(StrPathFilenameToCheck)
         Dim strFilename As String = myFi.Name
-        ' The base name is cut at the first dot but the extension is taken after the last one.
-        ' Example: "a.b.txt" gives candidates like "a (1).txt", so ".b" is lost.
-        Dim strJustFileNameToChangeExtension As String = GetTrueFilename(strFilename)
+        ' The base name keeps every dot but the extension's, so "a.b.txt" gives "a.b (1).txt".
+        Dim strJustFileNameToChangeExtension As String = Path.GetFileNameWithoutExtension(strFilename)
         Dim strExt As String = myFi.Extension
         Dim strPath As String = myFi.DirectoryName
         Dim k As Integer = 0
@@ -272,7 +271,7 @@ Module stcommon
     Public Function PathFilenameExistsIncrement(ByVal StrPathFilenameToCheck As String) As String
         Dim myFi As New FileInfo(StrPathFilenameToCheck)
         Dim strFilename As String = myFi.Name
-        Dim strJustFileNameToChangeExtension As String = GetTrueFilename(strFilename)
+        Dim strJustFileNameToChangeExtension As String = Path.GetFileNameWithoutExtension(strFilename)
         Dim strExt As String = myFi.Extension
         Dim strPath As String = myFi.DirectoryName
         Dim k As Integer = 0

@@ -336,7 +336,8 @@ Partial Public Class synergytoolsmain
             tmrdelayclearstatus.Enabled = True
             Dim StrFiles() As String = strarrmyselectedPathfilenames
             fi = New FileInfo(StrFiles(1))
-            StrOutputPathFilename = fi.DirectoryName & "\" & StrOutputFilename & ".pdf"
+            StrOutputPathFilename = fi.DirectoryName & "\" & StrOutputFilename
+            If Not StrOutputPathFilename.ToLower.EndsWith(".pdf") Then StrOutputPathFilename = StrOutputPathFilename & ".pdf"
             StrOutputPathFilename = fi.DirectoryName & "\" & FilenameExistsIncrement(StrOutputPathFilename)
 
             Dim pdfMerge As O2S.Components.PDF4NET.PDFFile.PDFFile
@@ -743,6 +744,18 @@ Partial Public Class synergytoolsmain
         Return BolValid
     End Function
 
+    ''' <summary>
+    ''' With the preview pane open and one file of a ValidExtension type selected, the pane shows
+    ''' that file.
+    ''' </summary>
+    Private Sub PreviewDocument()
+        If Not SplitContainer1.Panel2Collapsed AndAlso fileviewdocs.SelectedCount = 1 AndAlso ValidExtension(Path.GetExtension(fileviewdocs.FirstSelectedItem.Path)) Then
+            AxWebBrowser1.Navigate(fileviewdocs.FirstSelectedItem.Path)
+        Else
+            AxWebBrowser1.Navigate("about: Preview not available.")
+        End If
+    End Sub
+
     Private Sub DefaultPathToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DefaultPathToolStripMenuItem.Click
         If fdefaultpaths Is Nothing Then
             fdefaultpaths = New defaultpaths()
@@ -1134,7 +1147,8 @@ Partial Public Class synergytoolsmain
     End Sub
 
     Private Sub NotifyIconMain_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIconMain.MouseClick
-        mi.Invoke(NotifyIconMain, Nothing)
+        ' Mono's NotifyIcon has no private ShowContextMenu, so there the menu is shown directly.
+        If mi Is Nothing Then cmicon.Show(Cursor.Position) Else mi.Invoke(NotifyIconMain, Nothing)
     End Sub
 
     Private Sub NotifyIconMain_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles NotifyIconMain.MouseDoubleClick
