@@ -91,15 +91,16 @@ Namespace DebenuPDFLibraryLite1114
             Return _doc
         End Function
 
-        ''' <summary>Reads whether the file is encrypted and its extract permission (bit 5 of /P).</summary>
+        ''' <summary>
+        ''' Reads whether the file is encrypted (its /Encrypt dictionary, which PDFsharp keeps as the
+        ''' document's security handler, names a /Filter) and its extract permission (bit 5 of /P).
+        ''' </summary>
         Private Sub ReadSecurity(ByVal doc As PdfSharp.Pdf.PdfDocument)
-            _encrypted = doc.SecuritySettings.IsEncrypted
+            Dim handler As PdfSharp.Pdf.PdfDictionary = doc.SecurityHandler
+            _encrypted = handler IsNot Nothing AndAlso handler.Elements.ContainsKey("/Filter")
             _permitExtract = True
-            If _encrypted Then
-                Dim handler As PdfSharp.Pdf.PdfDictionary = doc.SecurityHandler
-                If handler IsNot Nothing AndAlso handler.Elements.ContainsKey("/P") Then
-                    _permitExtract = (handler.Elements.GetInteger("/P") And &H10) <> 0
-                End If
+            If _encrypted AndAlso handler.Elements.ContainsKey("/P") Then
+                _permitExtract = (handler.Elements.GetInteger("/P") And &H10) <> 0
             End If
         End Sub
 

@@ -179,6 +179,12 @@ Namespace O2S.Components.PDF4NET
             End SyncLock
         End Sub
 
+        ''' <summary>Throws a FileNotFoundException naming the font file when the wanted face is missing.</summary>
+        Friend Shared Sub RequireFace(ByVal isBold As Boolean, ByVal isItalic As Boolean)
+            Dim resolver As New LiberationSansResolver()
+            resolver.GetFont(resolver.ResolveTypeface("Helvetica", isBold, isItalic).FaceName)
+        End Sub
+
         Public Function ResolveTypeface(ByVal familyName As String, ByVal isBold As Boolean, ByVal isItalic As Boolean) As FontResolverInfo Implements IFontResolver.ResolveTypeface
             Dim face As String
             If isBold AndAlso isItalic Then
@@ -208,8 +214,9 @@ Namespace O2S.Components.PDF4NET
         End Function
 
         ''' <summary>
-        ''' Looks for the file in the "fonts" folder of each XDG data folder (the user's first),
-        ''' then in the user's ~/.fonts.
+        ''' Looks for the file in the "fonts" folder of the XDG data folders that the environment
+        ''' names and in the user's own font folders, then asks fontconfig (fc-list) for the files of
+        ''' the Liberation Sans family, which finds the system's fonts.
         ''' </summary>
         Private Shared Function FindFontFile(ByVal fileName As String) As String
             Dim roots As New List(Of String)
@@ -218,11 +225,11 @@ Namespace O2S.Components.PDF4NET
             If String.IsNullOrEmpty(dataHome) AndAlso Not String.IsNullOrEmpty(home) Then dataHome = Path.Combine(home, ".local/share")
             If Not String.IsNullOrEmpty(dataHome) Then roots.Add(Path.Combine(dataHome, "fonts"))
             Dim dataDirs As String = Environment.GetEnvironmentVariable("XDG_DATA_DIRS")
-            ' The freedesktop.org default when XDG_DATA_DIRS is not set.
-            If String.IsNullOrEmpty(dataDirs) Then dataDirs = "/usr/local/share:/usr/share"
-            For Each d As String In dataDirs.Split(":"c)
-                If d <> "" Then roots.Add(Path.Combine(d, "fonts"))
-            Next
+            If Not String.IsNullOrEmpty(dataDirs) Then
+                For Each d As String In dataDirs.Split(":"c)
+                    If d <> "" Then roots.Add(Path.Combine(d, "fonts"))
+                Next
+            End If
             If Not String.IsNullOrEmpty(home) Then roots.Add(Path.Combine(home, ".fonts"))
             Dim winFonts As String = Environment.GetFolderPath(Environment.SpecialFolder.Fonts)
             If Not String.IsNullOrEmpty(winFonts) Then roots.Add(winFonts)
@@ -237,7 +244,31 @@ Namespace O2S.Components.PDF4NET
                 Catch ex As IOException
                 End Try
             Next
-            Return Nothing
+            Return FindWithFontconfig(fileName)
+        End Function
+
+        ''' <summary>The first (in path order) of fontconfig's Liberation Sans files with this name, or Nothing.</summary>
+        Private Shared Function FindWithFontconfig(ByVal fileName As String) As String
+            Try
+                Dim psi As New System.Diagnostics.ProcessStartInfo("fc-list", "--format ""%{file}\n"" ""Liberation Sans""")
+                psi.UseShellExecute = False
+                psi.RedirectStandardOutput = True
+                psi.CreateNoWindow = True
+                Using p As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+                    Dim output As String = p.StandardOutput.ReadToEnd()
+                    p.WaitForExit(10000)
+                    Dim found As New List(Of String)
+                    For Each line As String In output.Split(New Char() {ControlChars.Lf, ControlChars.Cr}, StringSplitOptions.RemoveEmptyEntries)
+                        If String.Equals(Path.GetFileName(line), fileName, StringComparison.OrdinalIgnoreCase) AndAlso File.Exists(line) Then found.Add(line)
+                    Next
+                    If found.Count = 0 Then Return Nothing
+                    found.Sort(StringComparer.Ordinal)
+                    Return found(0)
+                End Using
+            Catch ex As Exception
+                ' No fontconfig here: the font is simply not found.
+                Return Nothing
+            End Try
         End Function
     End Class
 
@@ -388,15 +419,10 @@ Namespace O2S.Components.PDF4NET.Graphics
             End Set
         End Property
 
-        Friend ReadOnly Property Size As Double
-            Get
-                Return _size
-            End Get
-        End Property
-
         ''' <summary>The PDFsharp font for the current face, size and style (underline is drawn apart).</summary>
         Friend Function ToXFont() As XFont
             LiberationSansResolver.EnsureInstalled()
+            LiberationSansResolver.RequireFace(_bold, _italic)
             Dim style As XFontStyleEx = XFontStyleEx.Regular
             If _bold Then style = style Or XFontStyleEx.Bold
             If _italic Then style = style Or XFontStyleEx.Italic

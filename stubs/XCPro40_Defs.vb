@@ -102,10 +102,10 @@ Module XCPro40_Defs
     ''' The native call took an array of Count entries; a managed ByRef reaches only its first
     ''' element, so entry i (0 to Count - 1) is taken as DestPage = first.DestPage + i and
     ''' SrcPage = first.SrcPage + i, which is what the service's array holds (page i to page i).
-    ''' Pages are numbered from 0. The source page is scaled to fit the destination page, keeping
-    ''' its proportions, and centred on it, whatever the Alignment. The source is drawn as it was
-    ''' read from its file. Returns 0, or below 0 for a bad handle, an unread document, a page out
-    ''' of range or a drawing failure.
+    ''' Pages are numbered from 0. Each source page, as a viewer shows it (its /Rotate applied), is
+    ''' scaled to fit the destination page as shown, keeping its proportions, and centred on it,
+    ''' whatever the Alignment. The source is drawn as it was read from its file. Returns 0, or
+    ''' below 0 for a bad handle, an unread document, a page out of range or a drawing failure.
     ''' </summary>
     Public Function PXCp_PlaceContents(ByVal hDestDoc As Integer, ByVal hSrcDoc As Integer, ByVal Count As Integer, ByRef PlaceInfo As PXCp_ContentPlaceInfo, ByVal Flags As Integer) As Integer
         Dim dest As PXCpDocument = Lookup(hDestDoc)
@@ -115,10 +115,26 @@ Module XCPro40_Defs
         If Count < 0 Then Return PXCP_ERR_ARG
         If Count = 0 Then Return PXCP_OK
 
-        Dim srcPageCount As Integer
+        ' The source pages' rotations, and a copy of the source with them taken out: PDFsharp's
+        ' XPdfForm would turn a rotated page itself, so it is drawn upright and turned here.
+        Dim srcRotations As New List(Of Integer)
+        Dim formData As Byte()
         Try
-            Using probe As PdfSharp.Pdf.PdfDocument = PdfReader.Open(New MemoryStream(src.Data), PdfDocumentOpenMode.Import)
-                srcPageCount = probe.PageCount
+            Using copy As PdfSharp.Pdf.PdfDocument = PdfReader.Open(New MemoryStream(src.Data), PdfDocumentOpenMode.Modify)
+                Dim anyRotated As Boolean = False
+                For Each page As PdfSharp.Pdf.PdfPage In copy.Pages
+                    Dim r As Integer = PageRotation(page)
+                    srcRotations.Add(r)
+                    If r <> 0 Then anyRotated = True
+                    page.Elements.SetInteger("/Rotate", 0)
+                Next
+                If anyRotated Then
+                    Dim ms As New MemoryStream()
+                    copy.Save(ms, False)
+                    formData = ms.ToArray()
+                Else
+                    formData = src.Data
+                End If
             End Using
         Catch ex As Exception
             Return PXCP_ERR_NODOC
@@ -126,31 +142,77 @@ Module XCPro40_Defs
         For i As Integer = 0 To Count - 1
             Dim d As Integer = PlaceInfo.DestPage + i
             Dim s As Integer = PlaceInfo.SrcPage + i
-            If d < 0 OrElse d >= dest.Doc.PageCount OrElse s < 0 OrElse s >= srcPageCount Then Return PXCP_ERR_PAGE
+            If d < 0 OrElse d >= dest.Doc.PageCount OrElse s < 0 OrElse s >= srcRotations.Count Then Return PXCP_ERR_PAGE
         Next
 
         Try
-            Dim form As XPdfForm = XPdfForm.FromStream(New MemoryStream(src.Data))
+            Dim form As XPdfForm = XPdfForm.FromStream(New MemoryStream(formData))
             dest.Forms.Add(form)
             For i As Integer = 0 To Count - 1
                 Dim destPage As PdfSharp.Pdf.PdfPage = dest.Doc.Pages(PlaceInfo.DestPage + i)
-                form.PageIndex = PlaceInfo.SrcPage + i
+                Dim srcIndex As Integer = PlaceInfo.SrcPage + i
+                form.PageIndex = srcIndex
                 Using gfx As XGraphics = XGraphics.FromPdfPage(destPage, XGraphicsPdfPageOptions.Append)
-                    Dim pageW As Double = gfx.PageSize.Width
-                    Dim pageH As Double = gfx.PageSize.Height
+                    Dim shown As XSize = UseShownFrame(gfx, destPage)
                     Dim formW As Double = form.PointWidth
                     Dim formH As Double = form.PointHeight
                     If formW <= 0 OrElse formH <= 0 Then Return PXCP_ERR_PLACE
-                    Dim scale As Double = Math.Min(pageW / formW, pageH / formH)
-                    Dim w As Double = formW * scale
-                    Dim h As Double = formH * scale
-                    gfx.DrawImage(form, New XRect((pageW - w) / 2, (pageH - h) / 2, w, h))
+                    Dim rot As Integer = srcRotations(srcIndex)
+                    ' The upright source page turned as its /Rotate asks (clockwise): m takes a
+                    ' point of the upright page to the page as shown, of size srcShown.
+                    Dim m As XMatrix
+                    Dim srcShown As XSize
+                    Select Case rot
+                        Case 90
+                            m = New XMatrix(0, 1, -1, 0, formH, 0)
+                            srcShown = New XSize(formH, formW)
+                        Case 180
+                            m = New XMatrix(-1, 0, 0, -1, formW, formH)
+                            srcShown = New XSize(formW, formH)
+                        Case 270
+                            m = New XMatrix(0, -1, 1, 0, 0, formW)
+                            srcShown = New XSize(formH, formW)
+                        Case Else
+                            m = New XMatrix(1, 0, 0, 1, 0, 0)
+                            srcShown = New XSize(formW, formH)
+                    End Select
+                    Dim scale As Double = Math.Min(shown.Width / srcShown.Width, shown.Height / srcShown.Height)
+                    Dim offX As Double = (shown.Width - srcShown.Width * scale) / 2
+                    Dim offY As Double = (shown.Height - srcShown.Height * scale) / 2
+                    gfx.MultiplyTransform(New XMatrix(m.M11 * scale, m.M12 * scale, m.M21 * scale, m.M22 * scale, m.OffsetX * scale + offX, m.OffsetY * scale + offY))
+                    gfx.DrawImage(form, New XRect(0, 0, formW, formH))
                 End Using
             Next
             Return PXCP_OK
         Catch ex As Exception
             Return PXCP_ERR_PLACE
         End Try
+    End Function
+
+    Private Function PageRotation(ByVal page As PdfSharp.Pdf.PdfPage) As Integer
+        Return ((page.Rotate Mod 360) + 360) Mod 360
+    End Function
+
+    ''' <summary>
+    ''' XGraphics draws in the unrotated page; this turns gfx so that it draws in the page as a
+    ''' viewer shows it (points from the shown top-left corner), and returns the shown size.
+    ''' </summary>
+    Private Function UseShownFrame(ByVal gfx As XGraphics, ByVal page As PdfSharp.Pdf.PdfPage) As XSize
+        Dim w As Double = gfx.PageSize.Width
+        Dim h As Double = gfx.PageSize.Height
+        Select Case PageRotation(page)
+            Case 90
+                gfx.MultiplyTransform(New XMatrix(0, -1, 1, 0, 0, h))
+                Return New XSize(h, w)
+            Case 180
+                gfx.MultiplyTransform(New XMatrix(-1, 0, 0, -1, w, h))
+                Return New XSize(w, h)
+            Case 270
+                gfx.MultiplyTransform(New XMatrix(0, 1, -1, 0, w, 0))
+                Return New XSize(h, w)
+            Case Else
+                Return New XSize(w, h)
+        End Select
     End Function
 
     ''' <summary>

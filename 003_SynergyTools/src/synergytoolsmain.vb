@@ -586,7 +586,7 @@ Partial Public Class synergytoolsmain
 
     Private Function GetTrueFilenameFromPath(StrFullFilenamePath As String) As String
         Dim StrFilename As String
-        Dim StrParts() As String = Split(StrFullFilenamePath, "\")
+        Dim StrParts() As String = Split(StrFullFilenamePath, Path.DirectorySeparatorChar)
         Dim IntLast As Integer = UBound(StrParts)
         StrFilename = StrParts(IntLast)
         Return StrFilename
