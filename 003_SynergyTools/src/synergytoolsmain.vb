@@ -378,7 +378,8 @@ Partial Public Class synergytoolsmain
                                     End Try
                                 Case Else
                                     Try
-                                        If InStr(StrFiles(i), ":\") > 0 Then
+                                        ' A path with neither a drive nor a leading slash is a network path.
+                                        If InStr(StrFiles(i), ":\") > 0 OrElse StrFiles(i).StartsWith("/") Then
                                             StrSourcePath = StrFiles(i)
                                         Else
                                             StrSourcePath = "\\" & StrFiles(i)

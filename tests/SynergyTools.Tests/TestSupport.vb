@@ -97,3 +97,47 @@ Module TestSupport
         End Try
     End Sub
 End Module
+
+''' <summary>Documents for the tests: PDFs of blank pages of a given width, a small Word document.</summary>
+Module TestDocuments
+    Public Function MakePdf(StrPath As String, IntPages As Integer, Optional DblWidth As Double = 612) As String
+        Using doc As New PdfSharp.Pdf.PdfDocument()
+            For i As Integer = 1 To IntPages
+                Dim pg As PdfSharp.Pdf.PdfPage = doc.AddPage()
+                pg.Width = PdfSharp.Drawing.XUnit.FromPoint(DblWidth)
+                pg.Height = PdfSharp.Drawing.XUnit.FromPoint(792)
+            Next
+            doc.Save(StrPath)
+        End Using
+        Return StrPath
+    End Function
+
+    Public Function PageWidths(StrPath As String) As Double()
+        Using doc = PdfSharp.Pdf.IO.PdfReader.Open(StrPath, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Return doc.Pages.Cast(Of PdfSharp.Pdf.PdfPage)().Select(Function(p) p.Width.Point).ToArray()
+        End Using
+    End Function
+
+    Public Function MakeDocx(StrPath As String, StrText As String) As String
+        Using zip As New IO.Compression.ZipArchive(File.Create(StrPath), IO.Compression.ZipArchiveMode.Create)
+            Dim Parts As New Dictionary(Of String, String) From {
+                {"[Content_Types].xml", "<?xml version=""1.0""?><Types xmlns=""http://schemas.openxmlformats.org/package/2006/content-types""><Default Extension=""rels"" ContentType=""application/vnd.openxmlformats-package.relationships+xml""/><Default Extension=""xml"" ContentType=""application/xml""/><Override PartName=""/word/document.xml"" ContentType=""application/vnd.openxmlformats-officedocument.wordprocessingml.document.main+xml""/></Types>"},
+                {"_rels/.rels", "<?xml version=""1.0""?><Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"" Target=""word/document.xml""/></Relationships>"},
+                {"word/document.xml", "<?xml version=""1.0""?><w:document xmlns:w=""http://schemas.openxmlformats.org/wordprocessingml/2006/main""><w:body><w:p><w:r><w:t>" & StrText & "</w:t></w:r></w:p></w:body></w:document>"}}
+            For Each kv In Parts
+                Using w As New StreamWriter(zip.CreateEntry(kv.Key).Open())
+                    w.Write(kv.Value)
+                End Using
+            Next
+        End Using
+        Return StrPath
+    End Function
+
+    ''' <summary>The text of a PDF as poppler's pdftotext reads it, with each word's box.</summary>
+    Public Function PdfText(StrPath As String, Optional StrOptions As String = "") As String
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", StrOptions & " """ & StrPath & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim StrText As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return StrText
+    End Function
+End Module
