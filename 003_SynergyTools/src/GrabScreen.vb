@@ -9,8 +9,10 @@ Public Class GrabScreen
         Dim rcArea As Rectangle = pnlframe.RectangleToScreen(pnlframe.ClientRectangle)
         ' The frame is hidden first so that the capture holds what lies under it.
         Me.Hide()
-        Application.DoEvents()
-        System.Threading.Thread.Sleep(200)
+        For i As Integer = 1 To 10
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(30)
+        Next
         Dim StrImageFile As String = IO.Path.GetTempPath() & getGUID() & ".bmp"
         Using bmp As New Bitmap(rcArea.Width, rcArea.Height)
             Using g As Graphics = Graphics.FromImage(bmp)

@@ -112,6 +112,8 @@ Public Class setupsignature
         Dim StrNewImageFile As String = ""
         ' Every capture goes to this fixed name, so each new capture replaces the last one.
         StrNewImageFile = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\synergy\mycapture.bmp"
+        ' A first capture may come before any image file made the folder.
+        IO.Directory.CreateDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\synergy\")
         ' if the new image file exists already than delete it
         If IO.File.Exists(StrNewImageFile) Then
             IO.File.Delete(StrNewImageFile)

@@ -26,16 +26,17 @@ Public Class OcrQueueTests
 
     ' An image-only scan: the word drawn into a picture, the picture placed on a PDF page.
     Private Function Scan(word As String) As String
-        Dim png = Path.Combine(Work, word & ".png"), pdf = Path.Combine(Work, word & ".pdf")
+        Dim jpg = Path.Combine(Work, word & ".jpg"), pdf = Path.Combine(Work, word & ".pdf")
         Using bmp As New Bitmap(1000, 300), g = Graphics.FromImage(bmp), f As New Font("DejaVu Sans", 48)
             g.Clear(Color.White)
             g.DrawString(word, f, Brushes.Black, 40, 100)
-            bmp.Save(png, Imaging.ImageFormat.Png)
+            bmp.Save(jpg, Imaging.ImageFormat.Jpeg)
         End Using
         Using doc As New PdfSharp.Pdf.PdfDocument()
+            doc.Options.CompressContentStreams = False ' PDFsharp's Flate streams under Mono are cut short; ocrmypdf refuses them
             Dim page = doc.AddPage()
             page.Width = PdfSharp.Drawing.XUnit.FromPoint(500) : page.Height = PdfSharp.Drawing.XUnit.FromPoint(150)
-            Using gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(page), img = PdfSharp.Drawing.XImage.FromFile(png)
+            Using gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(page), img = PdfSharp.Drawing.XImage.FromFile(jpg)
                 gfx.DrawImage(img, 0, 0, 500, 150)
             End Using
             doc.Save(pdf)
