@@ -1,27 +1,27 @@
 ''' <summary>
-''' The home folder that Load and Home use, kept as scanspath keeps the scans folder.
+''' The home folder that Load and Home use, kept through scanspath's form and rule under the
+''' DefaultPath value.
 ''' </summary>
 Public Class defaultpaths
+    Inherits scanspath
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        scanspath.PickFolder(FolderBrowserDialog1, TextBox1)
+    Public Sub New()
+        MyBase.New()
+        StrValueName = "DefaultPath"
+        Label1.Text = "Default Path"
+        Me.Text = "Default Path"
     End Sub
 
-    Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
-        StrDefaultSynergyPath = scanspath.StorePath(TextBox1.Text, StrDefaultSynergyPath, "DefaultPath")
-        Me.Close()
-    End Sub
-
-    Private Sub btncancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click
-        Me.Close()
-    End Sub
+    Protected Overrides Property StrThePath As String
+        Get
+            Return StrDefaultSynergyPath
+        End Get
+        Set(ByVal value As String)
+            StrDefaultSynergyPath = value
+        End Set
+    End Property
 
     Private Sub defaultpaths_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         fdefaultpaths = Nothing
-    End Sub
-
-    Private Sub defaultpaths_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        TextBox1.Text = StrDefaultSynergyPath
-        TextBox1.Select()
     End Sub
 End Class

@@ -1,17 +1,28 @@
 Imports System.Windows.Forms
 Public Class scanspath
+    ' defaultpaths uses this form for the home folder, under its own value.
+    Protected StrValueName As String = "ScansPath"
+
+    Protected Overridable Property StrThePath As String
+        Get
+            Return StrScansPath
+        End Get
+        Set(ByVal value As String)
+            StrScansPath = value
+        End Set
+    End Property
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         PickFolder(FolderBrowserDialog1, TextBox1)
     End Sub
 
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
-        StrScansPath = StorePath(TextBox1.Text, StrScansPath, "ScansPath")
+        StrThePath = StorePath(TextBox1.Text, StrThePath, StrValueName)
         Me.Close()
     End Sub
 
     ''' <summary>
-    ''' defaultpaths and generalsettings pick their folders the same way.
+    ''' generalsettings picks its folders the same way.
     ''' </summary>
     Friend Shared Sub PickFolder(ByVal FolderBrowserDialog1 As FolderBrowserDialog, ByVal TextBox1 As TextBox)
         Dim bsel As System.Windows.Forms.DialogResult = FolderBrowserDialog1.ShowDialog()
@@ -21,8 +32,8 @@ Public Class scanspath
     End Sub
 
     ''' <summary>
-    ''' Returns the path to keep and writes it under the value name; defaultpaths and
-    ''' generalsettings store their folders by the same rule.
+    ''' Returns the path to keep and writes it under the value name; generalsettings stores its
+    ''' folders by the same rule.
     ''' </summary>
     Friend Shared Function StorePath(ByVal StrFolder As String, ByVal StrPath As String, ByVal StrValueName As String) As String
         ' A folder that does not exist leaves StrPath unchanged. That earlier value is then
@@ -45,12 +56,12 @@ Public Class scanspath
     End Sub
     Private Sub scanspath_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' This is cleared so the next request builds a fresh form.
-        If fscanspath IsNot Nothing Then
+        If fscanspath Is Me Then
             fscanspath = Nothing
         End If
     End Sub
     Private Sub scanspath_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        TextBox1.Text = StrScansPath
+        TextBox1.Text = StrThePath
         TextBox1.Select()
     End Sub
 End Class

@@ -141,6 +141,14 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub RegisterPdfScanViewerSaysSo()
+        Dim f As synergytoolsmain = OpenMain(NewFolder())
+        Answer("OK", Sub() f.RegisterPDFScanViewerToolStripMenuItem.PerformClick())
+        Assert.Equal({"PDF Viewer Registered!"}, Messages)
+        f.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub PreviewShowsOneDocumentOfAKnownType()
         Dim StrHome As String = NewFolder()
         Dim StrPdf As String = MakeFile(StrHome, "a.pdf")

@@ -2,7 +2,7 @@ Imports Xunit
 
 Public Class SettingsTests
     <Fact>
-    Public Sub DefaultPathMovesHomeAndKeepsIt()
+    Public Sub DefaultAndScansPathsAreKept()
         Dim StrHome As String = NewFolder()
         Dim StrOther As String = NewFolder()
         Dim f As synergytoolsmain = OpenMain(StrHome)
@@ -13,7 +13,12 @@ Public Class SettingsTests
             fdefaultpaths.btnok.PerformClick()
             Assert.Null(fdefaultpaths)
         Next
-        Assert.Equal(StrOther & "\", GetTool("DefaultPath"))
+        Assert.Equal({StrOther & "\", StrHome & "\"}, {GetTool("DefaultPath"), GetTool("ScansPath")})
+        f.ScansPathToolStripMenuItem.PerformClick()
+        fscanspath.TextBox1.Text = StrOther
+        fscanspath.btnok.PerformClick()
+        Assert.Null(fscanspath)
+        Assert.Equal(StrOther & "\", GetTool("ScansPath"))
         f.btnhome.PerformClick()
         Assert.Equal(StrOther, f.fileviewdocs.CurrentFolder)
         f.Dispose()
