@@ -24,6 +24,9 @@ Namespace O2S.Components.PDF4NET
         Public Sub New(ByVal fileName As String)
             Dim data As Byte() = File.ReadAllBytes(fileName)
             _doc = PdfReader.Open(New MemoryStream(data), PdfDocumentOpenMode.Modify)
+            ' PDFsharp's Flate streams come out cut short under Mono, so new streams stay plain.
+            _doc.Options.NoCompression = True
+            _doc.Options.CompressContentStreams = False
             _pages = New PDFPageCollection(_doc)
         End Sub
 

@@ -19,7 +19,7 @@ Module XCPro40_Defs
 
     <Flags>
     Public Enum PXCp_WriteFlags
-        ''' <summary>Compress the content streams when writing.</summary>
+        ''' <summary>Asks for compressed content streams; they are written plain here (see PXCp_ReadDocumentW).</summary>
         PXCp_WriteFlags_UseCompression = 1
     End Enum
 
@@ -87,6 +87,9 @@ Module XCPro40_Defs
         Try
             Dim data As Byte() = File.ReadAllBytes(pwFileName)
             Dim doc As PdfSharp.Pdf.PdfDocument = PdfReader.Open(New MemoryStream(data), PdfDocumentOpenMode.Modify)
+            ' PDFsharp's Flate streams come out cut short under Mono, so new streams stay plain.
+            doc.Options.NoCompression = True
+            doc.Options.CompressContentStreams = False
             entry.Release()
             entry.Data = data
             entry.Doc = doc
@@ -217,7 +220,7 @@ Module XCPro40_Defs
 
     ''' <summary>
     ''' Writes the handle's document to the file, replacing it (the only disposition there is).
-    ''' With UseCompression the content streams are compressed.
+    ''' The content streams are written plain whatever the flags (see PXCp_ReadDocumentW).
     ''' </summary>
     Public Function PXCp_WriteDocumentW(ByVal hDoc As Integer, ByVal pwFileName As String, ByVal Disposition As PXCp_CreationDisposition, ByVal Flags As PXCp_WriteFlags) As Integer
         Dim entry As PXCpDocument = Lookup(hDoc)
@@ -225,7 +228,6 @@ Module XCPro40_Defs
         If entry.Doc Is Nothing Then Return PXCP_ERR_NODOC
         If Disposition <> PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite Then Return PXCP_ERR_ARG
         Try
-            entry.Doc.Options.CompressContentStreams = (Flags And PXCp_WriteFlags.PXCp_WriteFlags_UseCompression) <> 0
             Dim ms As New MemoryStream()
             entry.Doc.Save(ms, False)
             File.WriteAllBytes(pwFileName, ms.ToArray())
