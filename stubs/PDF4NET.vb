@@ -119,17 +119,18 @@ Namespace O2S.Components.PDF4NET
     ''' <summary>
     ''' Page sizes and coordinates as a viewer shows the page, that is with its /Rotate applied.
     ''' PDFsharp's XGraphics draws in the unrotated page, so a rotated page gets a transform that
-    ''' turns shown coordinates (points from the shown top-left corner) into unrotated ones.
+    ''' turns shown coordinates (points from the shown top-left corner) into unrotated ones. The
+    ''' OCR service's XCPro40_Defs stand-in uses it too.
     ''' </summary>
-    Friend NotInheritable Class PageGeometry
+    Public NotInheritable Class PageGeometry
         Private Sub New()
         End Sub
 
-        Friend Shared Function Rotation(ByVal page As PdfSharp.Pdf.PdfPage) As Integer
+        Public Shared Function Rotation(ByVal page As PdfSharp.Pdf.PdfPage) As Integer
             Return ((page.Rotate Mod 360) + 360) Mod 360
         End Function
 
-        Friend Shared Function VisibleSize(ByVal page As PdfSharp.Pdf.PdfPage) As XSize
+        Public Shared Function VisibleSize(ByVal page As PdfSharp.Pdf.PdfPage) As XSize
             Dim box As PdfSharp.Pdf.PdfRectangle = page.MediaBox
             Dim w As Double = Math.Abs(box.Width)
             Dim h As Double = Math.Abs(box.Height)
@@ -139,7 +140,7 @@ Namespace O2S.Components.PDF4NET
         End Function
 
         ''' <summary>Sets gfx (made on page) to draw in shown coordinates; returns the shown size.</summary>
-        Friend Shared Function UseVisibleFrame(ByVal gfx As XGraphics, ByVal page As PdfSharp.Pdf.PdfPage) As XSize
+        Public Shared Function UseVisibleFrame(ByVal gfx As XGraphics, ByVal page As PdfSharp.Pdf.PdfPage) As XSize
             Dim w As Double = gfx.PageSize.Width
             Dim h As Double = gfx.PageSize.Height
             Select Case Rotation(page)

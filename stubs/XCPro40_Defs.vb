@@ -126,7 +126,7 @@ Module XCPro40_Defs
             Using copy As PdfSharp.Pdf.PdfDocument = PdfReader.Open(New MemoryStream(src.Data), PdfDocumentOpenMode.Modify)
                 Dim anyRotated As Boolean = False
                 For Each page As PdfSharp.Pdf.PdfPage In copy.Pages
-                    Dim r As Integer = PageRotation(page)
+                    Dim r As Integer = O2S.Components.PDF4NET.PageGeometry.Rotation(page)
                     srcRotations.Add(r)
                     If r <> 0 Then anyRotated = True
                     page.Elements.SetInteger("/Rotate", 0)
@@ -156,7 +156,7 @@ Module XCPro40_Defs
                 Dim srcIndex As Integer = PlaceInfo.SrcPage + i
                 form.PageIndex = srcIndex
                 Using gfx As XGraphics = XGraphics.FromPdfPage(destPage, XGraphicsPdfPageOptions.Append)
-                    Dim shown As XSize = UseShownFrame(gfx, destPage)
+                    Dim shown As XSize = O2S.Components.PDF4NET.PageGeometry.UseVisibleFrame(gfx, destPage)
                     Dim formW As Double = form.PointWidth
                     Dim formH As Double = form.PointHeight
                     If formW <= 0 OrElse formH <= 0 Then Return PXCP_ERR_PLACE
@@ -190,32 +190,6 @@ Module XCPro40_Defs
         Catch ex As Exception
             Return PXCP_ERR_PLACE
         End Try
-    End Function
-
-    Private Function PageRotation(ByVal page As PdfSharp.Pdf.PdfPage) As Integer
-        Return ((page.Rotate Mod 360) + 360) Mod 360
-    End Function
-
-    ''' <summary>
-    ''' XGraphics draws in the unrotated page; this turns gfx so that it draws in the page as a
-    ''' viewer shows it (points from the shown top-left corner), and returns the shown size.
-    ''' </summary>
-    Private Function UseShownFrame(ByVal gfx As XGraphics, ByVal page As PdfSharp.Pdf.PdfPage) As XSize
-        Dim w As Double = gfx.PageSize.Width
-        Dim h As Double = gfx.PageSize.Height
-        Select Case PageRotation(page)
-            Case 90
-                gfx.MultiplyTransform(New XMatrix(0, -1, 1, 0, 0, h))
-                Return New XSize(h, w)
-            Case 180
-                gfx.MultiplyTransform(New XMatrix(-1, 0, 0, -1, w, h))
-                Return New XSize(w, h)
-            Case 270
-                gfx.MultiplyTransform(New XMatrix(0, 1, -1, 0, w, 0))
-                Return New XSize(h, w)
-            Case Else
-                Return New XSize(w, h)
-        End Select
     End Function
 
     ''' <summary>

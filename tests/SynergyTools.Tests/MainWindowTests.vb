@@ -1,12 +1,7 @@
-Imports System.Reflection
 Imports LogicNP.FileViewControl
 Imports Xunit
 
 Public Class MainWindowTests
-    Private Shared Sub CallPrivate(o As Object, StrName As String, ParamArray Args() As Object)
-        o.GetType().GetMethod(StrName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Args)
-    End Sub
-
     <Fact>
     Public Sub ListsHomeAndMovesBetweenFolders()
         Dim StrHome As String = NewFolder()

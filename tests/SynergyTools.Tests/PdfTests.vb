@@ -80,8 +80,8 @@ Public Class PdfTests
             .txtprefix.Text = "Exhibit "
             .txtsuffix.Text = " of 9"
             .cmbfontsize.SelectedItem = "12"
-            .lblbold.GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(.lblbold, {EventArgs.Empty})
-            .lblitalic.GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(.lblitalic, {EventArgs.Empty})
+            CallPrivate(.lblbold, "OnClick", EventArgs.Empty)
+            CallPrivate(.lblitalic, "OnClick", EventArgs.Empty)
             .cmborientation.SelectedItem = "Top"
             .cmbalignment.SelectedItem = "Left"
             .MargHorz.Value = 1D

@@ -1,11 +1,6 @@
-Imports System.Reflection
 Imports Xunit
 
 Public Class ScansAndNotesTests
-    Private Shared Sub CallPrivate(o As Object, StrName As String, ParamArray Args() As Object)
-        o.GetType().GetMethod(StrName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Args)
-    End Sub
-
     <Fact>
     Public Sub ScansArePreviewedChosenAndPastedIntoTheFolderForOcr()
         Dim StrQueue As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "/Synergy Tools/stocrlist.txt"

@@ -55,6 +55,10 @@ Module TestSupport
         Loop While Now < Until
     End Sub
 
+    Public Sub CallPrivate(o As Object, StrName As String, ParamArray Args() As Object)
+        o.GetType().GetMethod(StrName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Args)
+    End Sub
+
     Public Function Item(fv As FileView, StrName As String) As ListItem
         Return fv.Items.First(Function(i) Path.GetFileName(i.Path) = StrName)
     End Function
