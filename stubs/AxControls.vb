@@ -52,16 +52,6 @@ Namespace AxSHDocVw
             End Get
         End Property
 
-        ''' <summary>The text shown: the address last given to Navigate.</summary>
-        Public Overrides Property Text As String
-            Get
-                Return _shown.Text
-            End Get
-            Set(value As String)
-                _shown.Text = value
-            End Set
-        End Property
-
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
