@@ -1,7 +1,9 @@
 ' Stand-in for LogicNP.FileViewControl (a file list control that cannot be had here): a working
 ' file list on a ListView. It shows the folders and then the files of CurrentFolder (backslash
 ' paths are accepted), in the columns Name, Size, Type and Date Modified, each offered first
-' through BeforeColumnAdd. A double-click on a folder opens it; GoUp and RefreshView; the
+' through BeforeColumnAdd. A double-click on a folder opens it; GoUp and RefreshView; a
+' FileSystemWatcher on CurrentFolder refreshes the list when files or folders there are added,
+' removed, renamed or changed, as a shell view follows its folder. The
 ' selection is read through SelectedItems, SelectedCount and FirstSelectedItem/NextSelectedItem.
 ' Events: ItemClick (a user's click on an item, after the selection changed), AfterSelectionChange
 ' and CurrentFolderChanged.
@@ -97,6 +99,8 @@ Namespace LogicNP.FileViewControl
         Private _quiet As Boolean
         Private _nextSelected As Integer
         Private _pressedItem As ListItem
+        Private _watcher As System.IO.FileSystemWatcher
+        Private _refreshQueued As Integer
 
         Public Event ItemClick As EventHandler(Of FileViewEventArgs)
         Public Event AfterSelectionChange As EventHandler(Of FileViewEventArgs)
@@ -137,6 +141,9 @@ Namespace LogicNP.FileViewControl
                 Dim changed As Boolean = Not String.Equals(folder, _currentFolder, StringComparison.Ordinal)
                 _currentFolder = folder
                 FillList(Not changed)
+                If changed Then
+                    WatchFolder()
+                End If
                 If changed Then
                     RaiseEvent CurrentFolderChanged(Me, EventArgs.Empty)
                 End If
@@ -229,6 +236,52 @@ Namespace LogicNP.FileViewControl
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
             MyBase.OnHandleCreated(e)
             BuildColumns()
+            If _refreshQueued = 1 Then
+                RefreshQueued()
+            End If
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso _watcher IsNot Nothing Then
+                _watcher.Dispose()
+                _watcher = Nothing
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
+        ''' <summary>Moves the watch to the current folder.</summary>
+        Private Sub WatchFolder()
+            If _watcher Is Nothing Then
+                _watcher = New System.IO.FileSystemWatcher()
+                _watcher.NotifyFilter = System.IO.NotifyFilters.FileName Or System.IO.NotifyFilters.DirectoryName Or
+                                        System.IO.NotifyFilters.LastWrite Or System.IO.NotifyFilters.Size
+                AddHandler _watcher.Created, AddressOf FolderChanged
+                AddHandler _watcher.Deleted, AddressOf FolderChanged
+                AddHandler _watcher.Changed, AddressOf FolderChanged
+                AddHandler _watcher.Renamed, AddressOf FolderChanged
+            End If
+            _watcher.EnableRaisingEvents = False
+            _watcher.Path = _currentFolder
+            _watcher.EnableRaisingEvents = True
+        End Sub
+
+        ''' <summary>Called on the watcher's thread: queues one refresh on the list's own thread for a
+        ''' burst of changes. Without a handle yet, the refresh waits for it.</summary>
+        Private Sub FolderChanged(sender As Object, e As System.IO.FileSystemEventArgs)
+            If System.Threading.Interlocked.Exchange(_refreshQueued, 1) = 1 Then
+                Return
+            End If
+            Try
+                MyBase.BeginInvoke(New MethodInvoker(AddressOf RefreshQueued))
+            Catch ex As Exception
+            End Try
+        End Sub
+
+        Private Sub RefreshQueued()
+            _refreshQueued = 0
+            If Not MyBase.IsDisposed Then
+                RefreshView()
+            End If
         End Sub
 
         Protected Overrides Sub OnItemSelectionChanged(e As ListViewItemSelectionChangedEventArgs)

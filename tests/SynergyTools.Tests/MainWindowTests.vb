@@ -52,6 +52,11 @@ Public Class MainWindowTests
         Dim StrNew As String = Path.Combine(StrHome, "letter v2.docx")
         Assert.Equal("draft", File.ReadAllText(StrNew))
         Assert.True(Now.Subtract(File.GetLastWriteTime(StrNew)).TotalMinutes < 1)
+        ' The list follows its folder: the copy appears, and so does a file another program writes.
+        MakeFile(StrHome, "from elsewhere.txt")
+        Pump(1500)
+        Assert.Equal({"from elsewhere.txt", "letter v2.docx", "letter.docx"}, f.fileviewdocs.Items.Select(Function(i) Path.GetFileName(i.Path)))
+        Assert.Equal("letter.docx", Path.GetFileName(f.fileviewdocs.SelectedItems.Single().Path))
         f.Dispose()
     End Sub
 
