@@ -1,7 +1,9 @@
 ' Stands in for Microsoft.Office.Interop.Word, the automation library of Microsoft Word (a host
 ' program). This is a plain stand-in, not Word: Documents.Open keeps the file's path; SaveAs2 with
 ' wdFormatPDF converts that file with LibreOffice (soffice --headless --convert-to pdf, with its own
-' profile under the temp folder); SaveAs copies the kept file to the path; Compare is not rebuilt.
+' profile under the temp folder); SaveAs copies the kept file to the path; Compare hands the
+' comparison to LibreOffice through wordcompare.py (Debian's python3-uno), whose result, a Word
+' document with tracked changes, becomes the document's file.
 ' Paths may come with Windows backslashes; they are turned into "/" before any file or soffice use.
 
 Namespace Microsoft.Office.Interop.Word
@@ -168,7 +170,8 @@ Namespace Microsoft.Office.Interop.Word
             CopyTo(TargetPath(FileName))
         End Sub
 
-        ''' <summary>Not rebuilt: the arguments are accepted and the document is left as it is.</summary>
+        ''' <summary>Turns the open document into its comparison with the revised document Name: the
+        ''' differences are marked as tracked changes (the other arguments are accepted and not used).</summary>
         Public Sub Compare(Name As String,
                            Optional AuthorName As Object = Nothing,
                            Optional CompareTarget As Object = Nothing,
@@ -178,6 +181,9 @@ Namespace Microsoft.Office.Interop.Word
                            Optional RemovePersonalInformation As Object = Nothing,
                            Optional RemoveDateAndTime As Object = Nothing)
             CheckOpen()
+            Dim result As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "wordcompare-" & Guid.NewGuid().ToString("N") & ".docx")
+            HostPaths.CompareDocuments(_path, TargetPath(Name), result)
+            _path = result
         End Sub
 
         Public Sub Close()
@@ -209,7 +215,7 @@ Namespace Microsoft.Office.Interop.Word
 
     End Class
 
-    ''' <summary>Path clean-up and the LibreOffice call behind SaveAs2.</summary>
+    ''' <summary>Path clean-up and the LibreOffice calls behind SaveAs2 and Compare.</summary>
     Friend NotInheritable Class HostPaths
 
         Private Const ConvertTimeoutMs As Integer = 180000
@@ -231,40 +237,14 @@ Namespace Microsoft.Office.Interop.Word
             Dim profile As String = System.IO.Path.Combine(work, "profile")
             System.IO.Directory.CreateDirectory(outDir)
             Try
-                Dim psi As New System.Diagnostics.ProcessStartInfo("soffice")
-                psi.Arguments = Quote("-env:UserInstallation=" & New Uri(profile).AbsoluteUri) &
-                                " --headless --norestore --convert-to pdf --outdir " & Quote(outDir) &
-                                " " & Quote(source)
-                psi.UseShellExecute = False
-                psi.CreateNoWindow = True
-                psi.RedirectStandardOutput = True
-                psi.RedirectStandardError = True
-                Dim output As New System.Text.StringBuilder()
-                Using proc As New System.Diagnostics.Process()
-                    proc.StartInfo = psi
-                    AddHandler proc.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then SyncLock output : output.AppendLine(e.Data) : End SyncLock
-                    AddHandler proc.ErrorDataReceived, Sub(s, e) If e.Data IsNot Nothing Then SyncLock output : output.AppendLine(e.Data) : End SyncLock
-                    Try
-                        proc.Start()
-                    Catch ex As System.ComponentModel.Win32Exception
-                        Throw New InvalidOperationException("LibreOffice (soffice) could not be started: " & ex.Message, ex)
-                    End Try
-                    proc.BeginOutputReadLine()
-                    proc.BeginErrorReadLine()
-                    If Not proc.WaitForExit(ConvertTimeoutMs) Then
-                        Try
-                            proc.Kill()
-                        Catch
-                        End Try
-                        Throw New TimeoutException("LibreOffice did not finish converting " & source & " within " & (ConvertTimeoutMs \ 1000) & " s.")
-                    End If
-                    proc.WaitForExit()
-                End Using
+                Dim output As String = Run("soffice", Quote("-env:UserInstallation=" & New Uri(profile).AbsoluteUri) &
+                                           " --headless --norestore --convert-to pdf --outdir " & Quote(outDir) &
+                                           " " & Quote(source), "converting " & source)
                 Dim made As String = System.IO.Path.Combine(outDir, System.IO.Path.GetFileNameWithoutExtension(source) & ".pdf")
                 If Not System.IO.File.Exists(made) Then
                     Dim pdfs As String() = System.IO.Directory.GetFiles(outDir, "*.pdf")
                     If pdfs.Length = 0 Then
-                        Throw New System.IO.IOException("LibreOffice made no PDF from " & source & ": " & output.ToString().Trim())
+                        Throw New System.IO.IOException("LibreOffice made no PDF from " & source & ": " & output)
                     End If
                     made = pdfs(0)
                 End If
@@ -281,6 +261,51 @@ Namespace Microsoft.Office.Interop.Word
                 End Try
             End Try
         End Sub
+
+        ''' <summary>
+        ''' Writes to result the comparison of original with revised, made by LibreOffice through
+        ''' wordcompare.py, which ships beside this library in the program's folder. python3-uno serves Debian's own python3, so that one runs it.
+        ''' </summary>
+        Friend Shared Sub CompareDocuments(original As String, revised As String, result As String)
+            Dim helper As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "wordcompare.py")
+            Dim output As String = Run("/usr/bin/python3", Quote(helper) & " " & Quote(original) & " " & Quote(revised) & " " & Quote(result),
+                                       "comparing " & original & " with " & revised)
+            If Not System.IO.File.Exists(result) Then
+                Throw New System.IO.IOException("LibreOffice made no comparison of " & original & " with " & revised & ": " & output)
+            End If
+        End Sub
+
+        ''' <summary>Runs a program to its end and gives what it wrote; one that cannot be started or
+        ''' does not end in time throws.</summary>
+        Private Shared Function Run(program As String, arguments As String, what As String) As String
+            Dim psi As New System.Diagnostics.ProcessStartInfo(program, arguments)
+            psi.UseShellExecute = False
+            psi.CreateNoWindow = True
+            psi.RedirectStandardOutput = True
+            psi.RedirectStandardError = True
+            Dim output As New System.Text.StringBuilder()
+            Using proc As New System.Diagnostics.Process()
+                proc.StartInfo = psi
+                AddHandler proc.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then SyncLock output : output.AppendLine(e.Data) : End SyncLock
+                AddHandler proc.ErrorDataReceived, Sub(s, e) If e.Data IsNot Nothing Then SyncLock output : output.AppendLine(e.Data) : End SyncLock
+                Try
+                    proc.Start()
+                Catch ex As System.ComponentModel.Win32Exception
+                    Throw New InvalidOperationException(program & " could not be started: " & ex.Message, ex)
+                End Try
+                proc.BeginOutputReadLine()
+                proc.BeginErrorReadLine()
+                If Not proc.WaitForExit(ConvertTimeoutMs) Then
+                    Try
+                        proc.Kill()
+                    Catch
+                    End Try
+                    Throw New TimeoutException("LibreOffice did not finish " & what & " within " & (ConvertTimeoutMs \ 1000) & " s.")
+                End If
+                proc.WaitForExit()
+            End Using
+            Return output.ToString().Trim()
+        End Function
 
         ' Mono splits the argument string as a shell does: double quotes, with \ " $ ` escaped.
         Private Shared Function Quote(arg As String) As String

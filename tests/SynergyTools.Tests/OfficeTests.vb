@@ -73,16 +73,24 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
-    Public Sub CompareRunsThroughWordWithoutAnError()
+    Public Sub CompareMarksTheChangesInTheSecondDocument()
         Dim StrHome As String = NewFolder()
-        MakeDocx(Path.Combine(StrHome, "v1.docx"), "first")
-        MakeDocx(Path.Combine(StrHome, "v2.docx"), "second")
+        Dim StrV1 As String = MakeDocx(Path.Combine(StrHome, "v1.docx"), "The quick brown fox")
+        Dim StrV2 As String = MakeDocx(Path.Combine(StrHome, "v2.docx"), "The slow brown fox")
+        Dim Original() As Byte = File.ReadAllBytes(StrV1)
         Dim f As synergytoolsmain = OpenMain(StrHome, True)
         ClickItem(f.fileviewdocs, "v1.docx")
         ClickItem(f.fileviewdocs, "v2.docx", True)
         Assert.True(f.btncompare.Enabled)
         Answer("OK", Sub() f.btncompare.PerformClick())
         Assert.Empty(Messages)
+        Dim StrXml As String
+        Using zip As New IO.Compression.ZipArchive(File.OpenRead(StrV2))
+            StrXml = New StreamReader(zip.GetEntry("word/document.xml").Open()).ReadToEnd()
+        End Using
+        Assert.Matches("<w:del [^>]*>.*<w:delText>quick</w:delText>", StrXml)
+        Assert.Matches("<w:ins [^>]*>.*<w:t>slow</w:t>", StrXml)
+        Assert.Equal(Original, File.ReadAllBytes(StrV1))
         f.Dispose()
     End Sub
 End Class
