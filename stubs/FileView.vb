@@ -143,8 +143,6 @@ Namespace LogicNP.FileViewControl
                 FillList(Not changed)
                 If changed Then
                     WatchFolder()
-                End If
-                If changed Then
                     RaiseEvent CurrentFolderChanged(Me, EventArgs.Empty)
                 End If
             End Set
