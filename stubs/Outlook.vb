@@ -12,6 +12,12 @@ Namespace Microsoft.Office.Interop.Outlook
         olMailItem = 0
     End Enum
 
+    Public Enum OlWindowState
+        olMaximized = 0
+        olMinimized = 1
+        olNormalWindow = 2
+    End Enum
+
     ''' <summary>The host program, as CreateObject("Outlook.Application") gives it.</summary>
     <ProgId("Outlook.Application")>
     Public Class Application
@@ -42,7 +48,7 @@ Namespace Microsoft.Office.Interop.Outlook
     ''' <summary>The window of an item (there is no screen window here).</summary>
     Public Class Inspector
 
-        Public Property WindowState As FormWindowState = FormWindowState.Normal
+        Public Property WindowState As OlWindowState = OlWindowState.olNormalWindow
 
         Public Sub Activate()
         End Sub

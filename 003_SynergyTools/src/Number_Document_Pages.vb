@@ -96,8 +96,11 @@ Public Class Number_Document_Pages
         If lblitalic.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then strstyle = strstyle & "Italic"
         If lblunderline.BorderStyle = Windows.Forms.BorderStyle.FixedSingle Then strstyle = strstyle & "Underline"
 
-        ' Val gives 0 for non-numeric size text, and Font rejects a size of 0.
-        lblpreview.Font = SetFont(cmbfonts.Text, CInt(Val(cmbfontsize.Text)), strstyle)
+        ' Val gives 0 for empty or non-numeric size text, and Font rejects a size of 0, so the
+        ' preview then keeps its current size.
+        Dim IntSize As Integer = CInt(Val(cmbfontsize.Text))
+        If IntSize < 1 Then IntSize = CInt(lblpreview.Font.Size)
+        lblpreview.Font = SetFont(cmbfonts.Text, IntSize, strstyle)
     End Sub
 
 
@@ -232,6 +235,7 @@ Public Class Number_Document_Pages
             ' way.
             ThePDF.SaveToFile(StrTheFile)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
         If BolSettingsExist = True Then

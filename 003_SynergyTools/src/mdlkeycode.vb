@@ -55,6 +55,7 @@ Module mdlkeycode
                     End If
                 End If
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
             End Try
         End If
 

@@ -48,23 +48,34 @@ Public Class setupsignature
                     If Not IO.Directory.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\synergy\") Then
                         IO.Directory.CreateDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\synergy\")
                     End If
-                    ' if the new image file exists already than delete it
-                    If IO.File.Exists(StrNewImageFile) Then
-                        ' File.Copy without overwrite throws if the target exists, so the old copy
-                        ' is deleted first.
-                        IO.File.Delete(StrNewImageFile)
+                    ' An image chosen from the signature folder itself is already in place.
+                    If String.Compare(IO.Path.GetFullPath(.FileName), IO.Path.GetFullPath(StrNewImageFile), True) <> 0 Then
+                        ' if the new image file exists already than delete it
+                        If IO.File.Exists(StrNewImageFile) Then
+                            ' File.Copy without overwrite throws if the target exists, so the old copy
+                            ' is deleted first.
+                            IO.File.Delete(StrNewImageFile)
+                        End If
+                        IO.File.Copy(.FileName, StrNewImageFile)
                     End If
-                    IO.File.Copy(.FileName, StrNewImageFile)
 
-                    ' Any failure above skips this write without a message, and the previous
-                    ' registry path stays in place.
+                    ' Any failure above skips this write, says why, and leaves the previous
+                    ' registry path and preview in place.
                     WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\SIGNATURE\", "ImageFile", StrNewImageFile)
                 Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Exit Sub
                 End Try
-                ' The preview reads the originally selected file, not the copy.
-                myStream = New IO.FileStream(.FileName, IO.FileMode.Open, IO.FileAccess.Read)
-                Me.PictureBox1.Image = Image.FromStream(myStream)
-                myStream.Close()
+                ' The preview reads the originally selected file, not the copy. A file that is not
+                ' an image is reported instead.
+                Try
+                    myStream = New IO.FileStream(.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                    Me.PictureBox1.Image = Image.FromStream(myStream)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                Finally
+                    If myStream IsNot Nothing Then myStream.Close()
+                End Try
             End If
         End With
     End Sub
@@ -94,6 +105,7 @@ Public Class setupsignature
                 Me.PictureBox1.Image = Image.FromStream(myStream)
                 myStream.Close()
             Catch ex As Exception
+                If myStream IsNot Nothing Then myStream.Close()
             End Try
         End If
     End Sub

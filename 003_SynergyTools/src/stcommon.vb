@@ -116,6 +116,7 @@ Module stcommon
             End If
 
             objSubKey.SetValue(ValueName, Value) 'Write Value
+            objSubKey.Close()
 
             Return True 'Everything seemed to work out
 
@@ -142,10 +143,11 @@ Module stcommon
             Case RegistryHive.DynData : RootKey = Registry.DynData
         End Select
         Try
-            Dim aKey As RegistryKey = RootKey.OpenSubKey(Key)
-            If Not aKey Is Nothing Then
-                Return CStr(aKey.GetValue(ValueName))
-            End If
+            Using aKey As RegistryKey = RootKey.OpenSubKey(Key)
+                If Not aKey Is Nothing Then
+                    Return CStr(aKey.GetValue(ValueName))
+                End If
+            End Using
         Catch ex As Exception
             ErrInfo = ex.Message
         Finally
@@ -156,7 +158,7 @@ Module stcommon
     End Function
     ''' <summary>
     ''' Every call starts a Word instance through COM and then quits it, so it is slow and needs
-    ''' Word installed. Versions not listed, including anything after 15.0, return "Not able to
+    ''' Word installed. Versions not listed, including anything after 16.0, return "Not able to
     ''' get".
     ''' </summary>
     Public Function GetMSWordVersion() As String
@@ -166,9 +168,9 @@ Module stcommon
         MWSWordVresionplainnumber = wordapp.Version
         Select Case MWSWordVresionplainnumber
             Case "7.0"
-                msversion2 = "97"
+                msversion2 = "95"
             Case "8.0"
-                msversion2 = "98"
+                msversion2 = "97"
             Case "9.0"
                 msversion2 = "2000"
             Case "10.0"
@@ -181,6 +183,8 @@ Module stcommon
                 msversion2 = "2010"
             Case "15.0"
                 msversion2 = "2013"
+            Case "16.0"
+                msversion2 = "2016"
             Case Else
                 msversion2 = "Not able to get"
         End Select
@@ -240,10 +244,9 @@ Module stcommon
         Return myStr
     End Function
     ''' <summary>
-    ''' Deletes only the files directly inside the folder. A file that cannot be deleted is retried
-    ''' every 200 ms without limit, so the call waits until it goes. Dir without attributes skips
-    ''' hidden and system files, and Directory.Delete is not recursive, so any leftover entry makes
-    ''' the folder delete fail silently.
+    ''' Deletes only the files directly inside the folder. A file that cannot be deleted is passed
+    ''' over. Dir without attributes skips hidden and system files, and Directory.Delete is not
+    ''' recursive, so any leftover entry makes the folder delete fail silently.
     ''' </summary>
     Public Sub DeleteDirectoryAndFilesInIt(ByVal StrDirToDelete As String)
         Dim StrFoundFile As String = ""
@@ -253,10 +256,10 @@ Module stcommon
             Try
                 File.Delete(StrDirToDelete & "\" & StrFoundFile)
                 System.Threading.Thread.Sleep(200)
-                StrFoundFile = Dir()     ' Get next entry.
             Catch ex As Exception
                 System.Threading.Thread.Sleep(200)
             End Try
+            StrFoundFile = Dir()     ' Get next entry.
         Loop
         Try
             IO.Directory.Delete(StrDirToDelete)

@@ -169,9 +169,10 @@ Partial Public Class synergytoolsmain
             StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutDateTime", Format(Now, "yyyy-MM-dd HH:mm:ss")))
             StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutSavePath", fileviewdocs.CurrentFolder))
             StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutMatterID", ""))
-            oApp.ActiveWindow.WindowState = FormWindowState.Normal
+            oApp.ActiveWindow.WindowState = Outlook.OlWindowState.olNormalWindow
             oApp.ActiveWindow.Activate()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -188,9 +189,10 @@ Partial Public Class synergytoolsmain
             oMsg = oApp.CreateItem(Outlook.OlItemType.olMailItem)
             oMsg.Display()
             oMsg.Body = vbCrLf & StrLinks & vbCrLf
-            oApp.ActiveWindow.WindowState = FormWindowState.Normal
+            oApp.ActiveWindow.WindowState = Outlook.OlWindowState.olNormalWindow
             oApp.ActiveWindow.Activate()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -203,7 +205,7 @@ Partial Public Class synergytoolsmain
         Dim oDoc As Word.Document
 
         If fileviewdocs.SelectedCount = 1 Then
-            If MSWordVersion = "2010" Or MSWordVersion = "2013" Then
+            If MSWordVersion = "2010" Or MSWordVersion = "2013" Or MSWordVersion = "2016" Then
                 ConvertWordDocToPDF()
             End If
         ElseIf fileviewdocs.SelectedCount > 1 AndAlso SelectedDocumentsAreWordOrPDF() Then
@@ -211,7 +213,7 @@ Partial Public Class synergytoolsmain
             For Each item In fileviewdocs.SelectedItems
                 fi = New FileInfo(item.Path)
                 If fi.Extension.ToLower = ".doc" Or fi.Extension.ToLower = ".docx" Or fi.Extension.ToLower = ".rtf" Then
-                    StrPdfFile = Replace(fi.FullName, fi.Extension, ".pdf")
+                    StrPdfFile = Path.ChangeExtension(fi.FullName, ".pdf")
                     StrPdfFile = fi.DirectoryName & "\" & FilenameExistsIncrement(StrPdfFile)
                     StrGuid = getGUID()
                     StrTempBase = Path.GetTempPath() & "\" & StrGuid
@@ -228,6 +230,10 @@ Partial Public Class synergytoolsmain
                         End If
                     Catch ex As Exception
                         MsgBox(ex.Message)
+                        If oWord IsNot Nothing Then
+                            oWord.Quit()
+                            oWord = Nothing
+                        End If
                     End Try
                     If File.Exists(StrTempFile) Then
                         Try
@@ -246,7 +252,7 @@ Partial Public Class synergytoolsmain
             Dim item As ListItem = fileviewdocs.FirstSelectedItem
             fi = New FileInfo(item.Path)
             If fi.Extension.ToLower = ".doc" Or fi.Extension.ToLower = ".docx" Or fi.Extension.ToLower = ".rtf" Then
-                Dim StrPdfFile As String = Replace(fi.FullName, fi.Extension, ".pdf")
+                Dim StrPdfFile As String = Path.ChangeExtension(fi.FullName, ".pdf")
                 StrPdfFile = fi.DirectoryName & "\" & FilenameExistsIncrement(StrPdfFile)
                 Dim StrTempFile As String
                 Dim StrGuid As String = getGUID()
@@ -266,6 +272,9 @@ Partial Public Class synergytoolsmain
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    If oWord IsNot Nothing Then
+                        oWord.Quit()
+                    End If
                 End Try
                 If File.Exists(StrTempFile) Then
                     Try
@@ -375,6 +384,7 @@ Partial Public Class synergytoolsmain
                                             fi = Nothing
                                         End If
                                     Catch ex As Exception
+                                        MsgBox(ex.Message)
                                     End Try
                                 Case Else
                                     Try
@@ -388,7 +398,7 @@ Partial Public Class synergytoolsmain
                                         StrTempFile = StrTempDir & "\" & fiSource.Name
                                         StrTempFile = StrTempDir & "\" & FilenameExistsIncrement(StrTempFile)
                                         File.Copy(fi.FullName, StrTempFile)
-                                        StrTempPdf = Replace(StrTempFile, fi.Extension, ".pdf")
+                                        StrTempPdf = Path.ChangeExtension(StrTempFile, ".pdf")
                                         StrTempPdf = StrTempDir & "\" & FilenameExistsIncrement(StrTempPdf)
                                         oWord = New Word.Application
                                         oDoc = oWord.Documents.Open(StrTempFile)
@@ -410,6 +420,11 @@ Partial Public Class synergytoolsmain
                                             fi = Nothing
                                         End If
                                     Catch ex As Exception
+                                        MsgBox(ex.Message)
+                                        If oWord IsNot Nothing Then
+                                            oWord.Quit()
+                                            oWord = Nothing
+                                        End If
                                     End Try
                             End Select
                         Catch ex As Exception
@@ -527,6 +542,8 @@ Partial Public Class synergytoolsmain
             Try
                 File.Copy(StrTheSourcePathFilename, StrNewPathFilename)
             Catch ex As Exception
+                MsgBox(ex.Message)
+                Exit Sub
             End Try
             SetDateOnFile(Now, StrNewPathFilename)
         Catch ex As Exception
@@ -545,7 +562,7 @@ Partial Public Class synergytoolsmain
             Dim DtCreated As DateTime = fi.CreationTime
             Dim StrExtension, StrDate, StrBaseName As String
             Dim DtModified As DateTime = fi.LastWriteTime
-            StrBaseName = Replace(StrFilename, fi.Extension, "")
+            StrBaseName = Path.GetFileNameWithoutExtension(StrFilename)
             StrDate = Format(DtCreated, "yyyy-MM-dd")
             StrExtension = fi.Extension
             Dim StrNewPathFilename As String
@@ -557,7 +574,8 @@ Partial Public Class synergytoolsmain
 
             If BolDated Then
                 If StrBaseName.Length > 9 Then
-                    StrNewPathFilename = fi.DirectoryName & "\" & StrDate & " " & StrBaseName.Substring(9) & StrExtension
+                    StrBaseName = StrBaseName.Substring(9)
+                    StrNewPathFilename = fi.DirectoryName & "\" & StrDate & " " & StrBaseName & StrExtension
                 Else
                     StrNewPathFilename = fi.DirectoryName & "\" & StrDate & " " & StrBaseName & StrExtension
                 End If
@@ -790,9 +808,10 @@ Partial Public Class synergytoolsmain
         If StrImageFile <> "" Then
             Try
                 fs = New FileStream(StrImageFile, FileMode.Open, FileAccess.Read)
-                PictureBox1.Image = Image.FromStream(fs)
+                PictureBox1.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             Catch ex As Exception
+                If fs IsNot Nothing Then fs.Close()
             End Try
         End If
     End Sub
@@ -972,11 +991,11 @@ Partial Public Class synergytoolsmain
     Private Sub CheckForUpdateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CheckForUpdateToolStripMenuItem.Click
         Dim StrNewVersion As String
         Dim wc As New System.Net.WebClient
-        StrNewVersion = wc.DownloadString("http://software.example/synergytoolsversion.txt")
+        StrNewVersion = wc.DownloadString("https://software.example/synergytoolsversion.txt")
         If VersionIsNewer(Application.ProductVersion, StrNewVersion) Then
             Dim result As DialogResult = MsgBox("There is a new version available." & vbCrLf & "Would you like to download and install it?", MsgBoxStyle.YesNo, "New Version")
             If result = DialogResult.Yes Then
-                Process.Start("http://software.example/install/synergytools.msi")
+                Process.Start("https://software.example/install/synergytools.msi")
                 End
             End If
         Else
@@ -1109,7 +1128,7 @@ Partial Public Class synergytoolsmain
                     oDoc.ShowRevisions = True
                     oDoc.PrintRevisions = True
                     oDoc.Compare(oCompareFile, oMissing, Word.WdCompareTarget.wdCompareTargetCurrent, True, True, False, False, False)
-                    oDoc.SaveAs(oCompareFile)
+                    oDoc.SaveAs(PathFilenameExistsIncrement(oCompareFile))
                     oWord.Visible = True
                     oWord.WindowState = Word.WdWindowState.wdWindowStateMaximize
                     oWord.ShowMe()

@@ -73,11 +73,12 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
-    Public Sub CompareMarksTheChangesInTheSecondDocument()
+    Public Sub CompareMarksTheChangesInANewDocumentBesideTheSecond()
         Dim StrHome As String = NewFolder()
         Dim StrV1 As String = MakeDocx(Path.Combine(StrHome, "v1.docx"), "The quick brown fox")
         Dim StrV2 As String = MakeDocx(Path.Combine(StrHome, "v2.docx"), "The slow brown fox")
         Dim Original() As Byte = File.ReadAllBytes(StrV1)
+        Dim Revised() As Byte = File.ReadAllBytes(StrV2)
         Dim f As synergytoolsmain = OpenMain(StrHome, True)
         ClickItem(f.fileviewdocs, "v1.docx")
         ClickItem(f.fileviewdocs, "v2.docx", True)
@@ -85,12 +86,13 @@ Public Class OfficeTests
         Answer("OK", Sub() f.btncompare.PerformClick())
         Assert.Empty(Messages)
         Dim StrXml As String
-        Using zip As New IO.Compression.ZipArchive(File.OpenRead(StrV2))
+        Using zip As New IO.Compression.ZipArchive(File.OpenRead(Path.Combine(StrHome, "v2 (1).docx")))
             StrXml = New StreamReader(zip.GetEntry("word/document.xml").Open()).ReadToEnd()
         End Using
         Assert.Matches("<w:del [^>]*>.*<w:delText>quick</w:delText>", StrXml)
         Assert.Matches("<w:ins [^>]*>.*<w:t>slow</w:t>", StrXml)
         Assert.Equal(Original, File.ReadAllBytes(StrV1))
+        Assert.Equal(Revised, File.ReadAllBytes(StrV2))
         f.Dispose()
     End Sub
 End Class

@@ -29,6 +29,22 @@ Public Class PdfTests
         Assert.Equal("new.pdf", FilenameExistsIncrement(Path.Combine(StrHome, "new.pdf")))
     End Sub
 
+    <Fact>
+    Public Sub MergeTempFolderCleanUpPassesOverAFileItCannotDelete()
+        Dim StrTemp As String = NewFolder()
+        Dim StrKept As String = MakeFile(StrTemp, "kept.pdf")
+        MakeFile(StrTemp, "gone.pdf")
+        Process.Start("chattr", "+i """ & StrKept & """").WaitForExit()
+        Try
+            Assert.ThrowsAny(Of Exception)(Sub() File.Delete(StrKept))
+            Dim Cleanup As Task = Task.Run(Sub() DeleteDirectoryAndFilesInIt(StrTemp))
+            Assert.True(Cleanup.Wait(10000))
+            Assert.Equal({StrKept}, Directory.GetFiles(StrTemp))
+        Finally
+            Process.Start("chattr", "-i """ & StrKept & """").WaitForExit()
+        End Try
+    End Sub
+
     ''' <summary>Each word's box from pdftotext -bbox: xMin, yMin, xMax for the word.</summary>
     Private Shared Function WordBoxes(StrPdf As String, StrWord As String) As Double()()
         Return Regex.Matches(PdfText(StrPdf, "-bbox"), "xMin=""([\d.]+)"" yMin=""([\d.]+)"" xMax=""([\d.]+)"" yMax=""[\d.]+"">" & StrWord & "<").Cast(Of Match)().
@@ -53,9 +69,15 @@ Public Class PdfTests
         Dim StrHome As String = NewFolder()
         Dim StrA As String = MakePdf(Path.Combine(StrHome, "a.pdf"), 3)
         Dim StrB As String = MakePdf(Path.Combine(StrHome, "b.pdf"), 3)
+        Dim StrOpen As String = MakePdf(Path.Combine(StrHome, "open.pdf"), 1)
         Dim f As synergytoolsmain = OpenMain(StrHome)
         NumberPages(f, "a.pdf", "Bottom", "Right")
         NumberPages(f, "b.pdf", "Top", "Center")
+        ' A PDF that another program holds open cannot be saved, and the user is told so.
+        Using Viewer As New FileStream(StrOpen, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Answer("OK", Sub() NumberPages(f, "open.pdf", "Top", "Left"))
+        End Using
+        Assert.Single(Messages)
         For i As Integer = 1 To 3
             Assert.Contains("Page " & i, PdfText(StrA, "-f " & i & " -l " & i))
         Next
@@ -79,8 +101,11 @@ Public Class PdfTests
         With fnumberpdfpages
             .txtprefix.Text = "Exhibit "
             .txtsuffix.Text = " of 9"
-            .cmbfontsize.SelectedItem = "12"
+            ' Bold turned off while the size box is empty: the preview keeps its size.
+            .cmbfontsize.Text = ""
             CallPrivate(.lblbold, "OnClick", EventArgs.Empty)
+            Assert.False(.lblpreview.Font.Bold)
+            .cmbfontsize.SelectedItem = "12"
             CallPrivate(.lblitalic, "OnClick", EventArgs.Empty)
             .cmborientation.SelectedItem = "Top"
             .cmbalignment.SelectedItem = "Left"

@@ -82,15 +82,8 @@ Public Class SettingsTests
         f2.Dispose()
     End Sub
 
-    <Fact>
-    Public Sub ChosenImageFileBecomesTheSignature()
-        Dim StrImage As String = Path.Combine(NewFolder(), "sig.png")
-        Using bmp As New Bitmap(60, 30)
-            bmp.Save(StrImage, Imaging.ImageFormat.Png)
-        End Using
-        Dim frm As New setupsignature()
-        frm.Show()
-        ' The open dialog is answered as a user would: the file's path typed, then Open.
+    ''' <summary>Select Image File, answered as a user would: the file's path typed, then Open.</summary>
+    Private Shared Sub ChooseImageFile(frm As setupsignature, StrImage As String)
         Dim tmr As New Timer With {.Interval = 200}
         AddHandler tmr.Tick, Sub()
                                  Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "DialogForm" AndAlso x.Visible)
@@ -103,10 +96,31 @@ Public Class SettingsTests
                              End Sub
         tmr.Start()
         frm.btnselectimagefile.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ChosenImageFileBecomesTheSignature()
+        Dim StrImage As String = Path.Combine(NewFolder(), "sig.png")
+        Using bmp As New Bitmap(60, 30)
+            bmp.Save(StrImage, Imaging.ImageFormat.Png)
+        End Using
+        Dim frm As New setupsignature()
+        frm.Show()
+        ChooseImageFile(frm, StrImage)
         Assert.Equal(New Size(60, 30), frm.PictureBox1.Image.Size)
         Dim StrCopy As String = GetTool("ImageFile", "SOFTWARE\SYNERGY\SIGNATURE\")
         Assert.EndsWith("sig.png", StrCopy)
         Assert.True(File.Exists(StrCopy))
+        ' The copy itself chosen again stays the signature.
+        frm.PictureBox1.Image = Nothing
+        Answer("OK", Sub() ChooseImageFile(frm, StrCopy.Replace("\", "/")))
+        Assert.Empty(Messages)
+        Assert.True(File.Exists(StrCopy))
+        Assert.Equal(StrCopy, GetTool("ImageFile", "SOFTWARE\SYNERGY\SIGNATURE\"))
+        Assert.Equal(New Size(60, 30), frm.PictureBox1.Image.Size)
+        ' A file that is no image, chosen under All Files, is reported.
+        Answer("OK", Sub() ChooseImageFile(frm, MakeFile(NewFolder(), "letter.txt")))
+        Assert.Single(Messages)
         frm.Close()
     End Sub
 End Class
