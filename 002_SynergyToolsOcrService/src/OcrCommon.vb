@@ -285,14 +285,27 @@ Module OcrCommon
     End Function
 
     ''' <summary>
-    ''' The address is pointer-sized, so it fits in a 32-bit and in a 64-bit process alike.
+    ''' The address is pointer-sized, so it fits in a 32-bit and in a 64-bit process alike. The
+    ''' string stays pinned, so the address stays valid, until FreePinnedStrings.
     ''' </summary>
     Public Function VarPtrAny(o As String) As IntPtr
         Dim handle As GCHandle = GCHandle.Alloc(o, GCHandleType.Pinned)
         Dim addr As IntPtr = handle.AddrOfPinnedObject
-        handle.Free()
+        PinnedStrings.Add(handle)
         Return addr
     End Function
+
+    Private ReadOnly PinnedStrings As New List(Of GCHandle)
+
+    ''' <summary>
+    ''' Releases the strings that VarPtrAny pinned, once the engine has used their addresses.
+    ''' </summary>
+    Public Sub FreePinnedStrings()
+        For Each handle As GCHandle In PinnedStrings
+            handle.Free()
+        Next
+        PinnedStrings.Clear()
+    End Sub
 
     ''' <summary>
     ''' Creating an event source needs administrative rights. A failure here is ignored and the
@@ -316,7 +329,7 @@ Module OcrCommon
         Dim StrResult As String = "Unknown Error"
         If (IO.File.Exists(StrThePathFilename) = False) Then
             StrResult = "Document does not exist"
-
+            Return StrResult
         End If
 
         Dim Rcode As Integer = 0
@@ -364,6 +377,8 @@ Module OcrCommon
         If (IS_DS_FAILED(Rcode) <> 0) Then
 
             StrResult = "Failed to load PDF"
+            OCR_Delete(doc)
+            If IO.File.Exists(TempPathFilename) Then IO.File.Delete(TempPathFilename)
             Return StrResult
         End If
 
@@ -389,6 +404,7 @@ Module OcrCommon
         options.ImageFlags = OCR_ImageProcessingFlags.OCR_Image_SuppressOutput And OCR_ImageProcessingFlags.OCR_Image_SuppressOutput
 
         Rcode = OCR_MakeSearchable(doc, options, 0)
+        FreePinnedStrings()
 
         If (IS_DS_FAILED(Rcode) <> 0) Then
 
@@ -397,9 +413,9 @@ Module OcrCommon
 
         Else
             ' The existence of the "~" file is what allows the replacement step below to run.
-            OCR_SaveA(doc, TempPathFilename & "~")
+            Rcode = OCR_SaveA(doc, TempPathFilename & "~")
 
-            StrResult = "OK"
+            StrResult = If(IS_DS_FAILED(Rcode) <> 0, "Save searchable failed " & Str(Rcode), "OK")
 
 
         End If
@@ -428,6 +444,8 @@ Module OcrCommon
                         LogMessage("Error determining page count for " & TempPathFilename & "~")
                     End Try
 
+                    Dim mainDocHandle As Int32
+                    Dim ocrDocHandle As Int32
                     Try
                         LogMessage("About to merge searchable text pdf with original image one " & TempPathFilename & " with " & TempPathFilename & "~")
                         ' Each entry maps page i to page i, so the array needs exactly PageCount
@@ -439,8 +457,6 @@ Module OcrCommon
                             PageInfo(i).DestPage = i
                             PageInfo(i).SrcPage = i
                         Next
-                        Dim mainDocHandle As Int32
-                        Dim ocrDocHandle As Int32
 
                         XCPro40_Defs.PXCp_Init(mainDocHandle, "YOUR-OCR-LICENSE-KEY", "YOUR-OCR-DEVELOPER-CODE")
                         XCPro40_Defs.PXCp_Init(ocrDocHandle, "YOUR-OCR-LICENSE-KEY", "YOUR-OCR-DEVELOPER-CODE")
@@ -458,33 +474,39 @@ Module OcrCommon
                         XCPro40_Defs.PXCp_Delete(ocrDocHandle)
                         mainDocHandle = Nothing
                         ocrDocHandle = Nothing
+                        If IS_DS_FAILED(retval) <> 0 Or IS_DS_FAILED(Rcode) <> 0 Then
+                            StrResult = "Problems with OCR function merging text with image version"
+                        End If
                     Catch ex As Exception
+                        XCPro40_Defs.PXCp_Delete(mainDocHandle)
+                        XCPro40_Defs.PXCp_Delete(ocrDocHandle)
                         StrResult = "Problems with OCR function merging text with image version"
                     End Try
 
 
-                    ' An exception from the merge only sets the status text, so this step still
-                    ' runs and the "~" file is used in whatever state it was left.
-                    Try
-                        LogMessage("Deleting Original " & StrThePathFilename)
-                        IO.File.Delete(StrThePathFilename)
-                    Catch ex As Exception
-                        LogMessage("Problems Deleting Original " & StrThePathFilename)
-                    End Try
-                    ' If the delete failed, for example because the file is locked, the original
-                    ' stays and the "~" file is not moved into place.
-                    If (IO.File.Exists(StrThePathFilename) = False) Then
-                        ' As long as the original doc does not exist, lets re-instate our ocr'd doc into the users db
-                        LogMessage("Replacing Original " & StrThePathFilename & " with " & TempPathFilename & "~")
-                        IO.File.Move(TempPathFilename & "~", StrThePathFilename)
-                        ' Now try to preserve the original and last write time of the user doc
-                        Dim FileInfo1 As New System.IO.FileInfo(StrThePathFilename)
-                        FileInfo1.CreationTime = docCreationTime
-                        FileInfo1.LastWriteTime = docModificationTime
-                        FileInfo1.Refresh()
-                        FileInfo1 = Nothing
-                    Else
-                        LogMessage("Original " & StrThePathFilename & " Still Exists, unable to replace.")
+                    ' A merge that failed leaves the original as it is.
+                    If StrResult = "OK" Then
+                        Try
+                            LogMessage("Deleting Original " & StrThePathFilename)
+                            IO.File.Delete(StrThePathFilename)
+                        Catch ex As Exception
+                            LogMessage("Problems Deleting Original " & StrThePathFilename)
+                        End Try
+                        ' If the delete failed, for example because the file is locked, the original
+                        ' stays and the "~" file is not moved into place.
+                        If (IO.File.Exists(StrThePathFilename) = False) Then
+                            ' As long as the original doc does not exist, lets re-instate our ocr'd doc into the users db
+                            LogMessage("Replacing Original " & StrThePathFilename & " with " & TempPathFilename & "~")
+                            IO.File.Move(TempPathFilename & "~", StrThePathFilename)
+                            ' Now try to preserve the original and last write time of the user doc
+                            Dim FileInfo1 As New System.IO.FileInfo(StrThePathFilename)
+                            FileInfo1.CreationTime = docCreationTime
+                            FileInfo1.LastWriteTime = docModificationTime
+                            FileInfo1.Refresh()
+                            FileInfo1 = Nothing
+                        Else
+                            LogMessage("Original " & StrThePathFilename & " Still Exists, unable to replace.")
+                        End If
                     End If
                 Else
                     StrResult = "Doc Changed During OCR"
@@ -492,16 +514,17 @@ Module OcrCommon
             Else
                 StrResult = "Doc No Longer Exists During OCR"
             End If
-            ' Only the PDF4NET copy is removed here. After a successful replacement the "~" file
-            ' no longer exists, because it was moved.
-            If (IO.File.Exists(TempPathFilename)) Then
-                Try
-                    IO.File.Delete(TempPathFilename)
-                Catch ex As Exception
-                    LogMessage("Problems deleting temp ocr doc " & TempPathFilename)
-                End Try
+        End If
+        ' The PDF4NET copy is removed here, and so is the "~" file where it was not moved into
+        ' place.
+        If (IO.File.Exists(TempPathFilename)) Then
+            Try
+                IO.File.Delete(TempPathFilename)
+                IO.File.Delete(TempPathFilename & "~")
+            Catch ex As Exception
+                LogMessage("Problems deleting temp ocr doc " & TempPathFilename)
+            End Try
 
-            End If
         End If
         Return StrResult
     End Function
@@ -514,7 +537,7 @@ Module OcrCommon
         Dim StrResult As String = "Unknown Error"
         If (IO.File.Exists(StrThePathFilename) = False) Then
             StrResult = "Document does not exist"
-
+            Return StrResult
         End If
 
         Dim Rcode As Integer = 0
@@ -544,6 +567,8 @@ Module OcrCommon
         If (IS_DS_FAILED(Rcode) <> 0) Then
 
             StrResult = "Failed to load PDF"
+            OCR_Delete(doc)
+            If IO.File.Exists(TempPathFilename) Then IO.File.Delete(TempPathFilename)
             Return StrResult
         End If
 
@@ -562,15 +587,16 @@ Module OcrCommon
         options.DataPath = VarPtrAny(dpath)
         options.accMode = 0
         Rcode = OCR_MakeSearchable(doc, options, 0)
+        FreePinnedStrings()
 
         If (IS_DS_FAILED(Rcode) <> 0) Then
 
             StrResult = "Make searchable failed " & Str(Rcode)
 
         Else
-            OCR_SaveA(doc, TempPathFilename & "~")
+            Rcode = OCR_SaveA(doc, TempPathFilename & "~")
 
-            StrResult = "OK"
+            StrResult = If(IS_DS_FAILED(Rcode) <> 0, "Save searchable failed " & Str(Rcode), "OK")
 
 
         End If
@@ -717,9 +743,9 @@ Module OcrCommon
     ''' not changed, and exceptions go to the caller.
     ''' </summary>
     Public Sub SaveDocAsNewO2SPDF(StrTheDocToSave As String, StrTheSaveFilename As String)
-        Dim pdfDoc As New PDFDocument(StrTheDocToSave)
-        pdfDoc.Save(StrTheSaveFilename)
-        pdfDoc.Dispose()
+        Using pdfDoc As New PDFDocument(StrTheDocToSave)
+            pdfDoc.Save(StrTheSaveFilename)
+        End Using
 
     End Sub
 

@@ -136,7 +136,7 @@ Imports System.Security.Permissions
     Public Overrides Sub Uninstall(ByVal savedState As IDictionary)
 
         If savedState Is Nothing Then Exit Sub
-        MyBase.Rollback(savedState)
+        MyBase.Uninstall(savedState)
 
     End Sub
 

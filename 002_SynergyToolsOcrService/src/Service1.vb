@@ -100,71 +100,75 @@ Public Class Service1
             BolProcessingDocument = True
             OcrCommon.LogMessage("BolProcessingDocument = True")
 
-            Dim StrTempFileLocation As String = Environment.GetFolderPath(SpecialFolder.CommonApplicationData) & "\Synergy Tools\"
-            Dim StrStocrFileName As String
-            Dim StrStocrResult As String
+            Try
+                Dim StrTempFileLocation As String = Environment.GetFolderPath(SpecialFolder.CommonApplicationData) & "\Synergy Tools\"
+                Dim StrStocrFileName As String
+                Dim StrStocrResult As String
 
-            OcrCommon.LogMessage("ST OCR checking for " & StrTempFileLocation & "processing stocrlist.txt")
+                OcrCommon.LogMessage("ST OCR checking for " & StrTempFileLocation & "processing stocrlist.txt")
 
-            ' The queue is renamed before reading so a new stocrlist.txt can be written meanwhile.
-            ' A processing file left by an interrupted pass is finished first, and the new list
-            ' waits for a later tick.
-            If Not System.IO.File.Exists(StrTempFileLocation & "processing stocrlist.txt") AndAlso System.IO.File.Exists(StrTempFileLocation & "stocrlist.txt") Then
-                My.Computer.FileSystem.MoveFile(StrTempFileLocation & "stocrlist.txt", StrTempFileLocation & "processing stocrlist.txt")
-            End If
+                ' The queue is renamed before reading so a new stocrlist.txt can be written meanwhile.
+                ' A processing file left by an interrupted pass is finished first, and the new list
+                ' waits for a later tick.
+                If Not System.IO.File.Exists(StrTempFileLocation & "processing stocrlist.txt") AndAlso System.IO.File.Exists(StrTempFileLocation & "stocrlist.txt") Then
+                    My.Computer.FileSystem.MoveFile(StrTempFileLocation & "stocrlist.txt", StrTempFileLocation & "processing stocrlist.txt")
+                End If
 
-            If System.IO.File.Exists(StrTempFileLocation & "processing stocrlist.txt") Then
+                If System.IO.File.Exists(StrTempFileLocation & "processing stocrlist.txt") Then
 
-                OcrCommon.LogMessage(StrTempFileLocation & "processing stocrlist.txt exists processing it")
+                    OcrCommon.LogMessage(StrTempFileLocation & "processing stocrlist.txt exists processing it")
 
-                Using FileStr As New StreamReader(StrTempFileLocation & "processing stocrlist.txt")
+                    Using FileStr As New StreamReader(StrTempFileLocation & "processing stocrlist.txt")
 
-                    ' There is one document path per line. ReadLine returns Nothing at end of
-                    ' file, which ends the loop. A read error skips that line.
-                    Do
-                        Dim read = False
+                        ' There is one document path per line. ReadLine returns Nothing at end of
+                        ' file, which ends the loop. A read error skips that line.
+                        Do
+                            Dim read = False
 
-                        Try
-                            StrStocrFileName = FileStr.ReadLine()
-                        Catch ex As Exception
-                            read = True
-                            OcrCommon.LogMessage(ex.Message)
-                        End Try
+                            Try
+                                StrStocrFileName = FileStr.ReadLine()
+                            Catch ex As Exception
+                                read = True
+                                OcrCommon.LogMessage(ex.Message)
+                            End Try
 
-                        If StrStocrFileName Is Nothing Then
-                            read = True
-                        End If
+                            If StrStocrFileName Is Nothing Then
+                                read = True
+                            End If
 
-                        If read = False Then
-                            Dim docfile = StrStocrFileName
-                            StrStocrResult = ""
+                            If read = False Then
+                                Dim docfile = StrStocrFileName
+                                StrStocrResult = ""
 
-                            OcrCommon.LogMessage("Processing " & docfile & " for ocr")
+                                OcrCommon.LogMessage("Processing " & docfile & " for ocr")
 
-                            ' OCR runs synchronously, so one long document holds the flag for the
-                            ' whole pass.
-                            StrStocrResult = OcrCommon.OCRDocument(docfile)
+                                ' OCR runs synchronously, so one long document holds the flag for the
+                                ' whole pass.
+                                StrStocrResult = OcrCommon.OCRDocument(docfile)
 
-                            OcrCommon.LogMessage("Done Processing " & docfile & " for ocr.  Result=" & StrStocrResult)
+                                OcrCommon.LogMessage("Done Processing " & docfile & " for ocr.  Result=" & StrStocrResult)
 
-                        End If
-                    Loop While StrStocrFileName IsNot Nothing
+                            End If
+                        Loop While StrStocrFileName IsNot Nothing
 
-                End Using
+                    End Using
 
-            End If
+                End If
 
-            ' The list is deleted once every line has been tried, whatever the results were. If
-            ' the delete fails, the same list is processed again on the next tick.
-            If System.IO.File.Exists(StrTempFileLocation & "processing stocrlist.txt") Then
-                Try
-                    System.IO.File.Delete(StrTempFileLocation & "processing stocrlist.txt")
-                Catch ex As Exception
+                ' The list is deleted once every line has been tried, whatever the results were. If
+                ' the delete fails, the same list is processed again on the next tick.
+                If System.IO.File.Exists(StrTempFileLocation & "processing stocrlist.txt") Then
+                    Try
+                        System.IO.File.Delete(StrTempFileLocation & "processing stocrlist.txt")
+                    Catch ex As Exception
+                        OcrCommon.LogMessage(ex.Message)
+                    End Try
+                End If
 
-                End Try
-            End If
-
-            BolProcessingDocument = False
+            Finally
+                ' Cleared however the pass ends, so a pass that fails does not stop later ticks.
+                BolProcessingDocument = False
+            End Try
 
         End If
 

@@ -53,8 +53,8 @@ Public Class OcrQueueTests
         End Using
     End Function
 
-    Private Shared Sub Tick()
-        Dim svc As New Synergy_Tools_Ocr_Service.Service1()
+    Private Shared Sub Tick(Optional svc As Synergy_Tools_Ocr_Service.Service1 = Nothing)
+        If svc Is Nothing Then svc = New Synergy_Tools_Ocr_Service.Service1()
         svc.tmrProcessPdfForOcr.Enabled = False
         GetType(Synergy_Tools_Ocr_Service.Service1).GetMethod("tmrProcessPdfForOcr_Elapsed_1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(svc, New Object() {Nothing, Nothing})
     End Sub
@@ -98,5 +98,18 @@ Public Class OcrQueueTests
         Tick()
         AssertSearchable(second, "Exhibit")
         Global.Xunit.Assert.False(File.Exists(List))
+    End Sub
+
+    <Global.Xunit.Fact>
+    Public Sub AListStillBeingWrittenIsTakenOnALaterTick()
+        Dim pdf = Scan("Stipulation")
+        File.WriteAllLines(List, {pdf})
+        Dim svc As New Synergy_Tools_Ocr_Service.Service1()
+        ' Scan Paste still has the list open, so this pass fails.
+        Using Writer As New FileStream(List, FileMode.Append, FileAccess.Write, FileShare.None)
+            Global.Xunit.Assert.ThrowsAny(Of Exception)(Sub() Tick(svc))
+        End Using
+        Tick(svc)
+        AssertSearchable(pdf, "Stipulation")
     End Sub
 End Class
