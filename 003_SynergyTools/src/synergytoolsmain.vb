@@ -7,13 +7,12 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 
 Partial Public Class synergytoolsmain
 
-    Private mi As MethodInfo = GetType(NotifyIcon).GetMethod("ShowContextMenu", BindingFlags.Instance Or BindingFlags.NonPublic)
-    Private BolLoading As Object = True
+    Private ShowContextMenuMethod As MethodInfo = GetType(NotifyIcon).GetMethod("ShowContextMenu", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private BolLoading As Boolean = True
     Private BolClosing As Boolean = False
-    Private oDocument As Object
-    Private strarrmyselectedPathfilenames(1000) As String
-    Private strarrselectedcount As Integer
-    Private strarrmyselectedfilenames(1000) As String
+    Private StrSelectedPathFilenames(1000) As String
+    Private IntSelectedFileCount As Integer
+    Private StrSelectedFilenames(1000) As String
     Private BolSubDirectories As Boolean
 
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
@@ -59,8 +58,6 @@ Partial Public Class synergytoolsmain
         fmain = Me
         Dim StrTempPath As String
         Dim StrViewerRegistered As String = ""
-        Dim StrResult As String
-
         Try
             StrViewerRegistered = RegValue(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "ViewerRegistered", "")
         Catch ex As Exception
@@ -69,7 +66,7 @@ Partial Public Class synergytoolsmain
             StrViewerRegistered = ""
         End If
         If StrViewerRegistered = "" Then
-            StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "ViewerRegistered", "True"))
+            WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "ViewerRegistered", "True")
             RegisterPDFXChange()
             RegisterPDFXChangeDLL()
         End If
@@ -91,7 +88,7 @@ Partial Public Class synergytoolsmain
         End Try
         If StrDefaultSynergyPath Is Nothing Then
             StrDefaultSynergyPath = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\"
-            StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "DefaultPath", StrDefaultSynergyPath))
+            WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "DefaultPath", StrDefaultSynergyPath)
         End If
 
         Try
@@ -100,7 +97,7 @@ Partial Public Class synergytoolsmain
         End Try
         If StrScansPath Is Nothing Then
             StrScansPath = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\"
-            StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "ScansPath", StrScansPath))
+            WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", "ScansPath", StrScansPath)
         End If
 
         fileviewdocs.SetColumnWidth("Name", 0, 600)
@@ -133,7 +130,7 @@ Partial Public Class synergytoolsmain
         OpenExternalApplication(fileviewdocs.CurrentFolder, False)
     End Sub
 
-    Private Sub ButtonItem7_Activate(sender As Object, e As EventArgs) Handles btncopyfilepath.Activate
+    Private Sub btncopyfilepath_Activate(sender As Object, e As EventArgs) Handles btncopyfilepath.Activate
         Dim item As ListItem
         Dim StrPaths As String = String.Empty
         For Each item In fileviewdocs.SelectedItems
@@ -150,25 +147,20 @@ Partial Public Class synergytoolsmain
 
     Private Sub btnemaildocument_Activate(sender As Object, e As EventArgs) Handles btnemaildocument.Activate
         Dim oApp As Outlook.Application
-        Dim StrResult As String
         Dim oMsg As Outlook.MailItem
-        Dim StrBody As String
         Dim item As ListItem
-        Dim StrAttachment As String
         Try
             oApp = CreateObject("Outlook.Application")
             oMsg = oApp.CreateItem(Outlook.OlItemType.olMailItem)
             oMsg.Display()
-            StrBody = ""
             If fileviewdocs.SelectedCount > 0 Then
-                StrAttachment = ""
                 For Each item In fileviewdocs.SelectedItems
                     oMsg.Attachments.Add(item.Path)
                 Next
             End If
-            StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutDateTime", Format(Now, "yyyy-MM-dd HH:mm:ss")))
-            StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutSavePath", fileviewdocs.CurrentFolder))
-            StrResult = CStr(WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutMatterID", ""))
+            WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutDateTime", Format(Now, "yyyy-MM-dd HH:mm:ss"))
+            WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutSavePath", fileviewdocs.CurrentFolder)
+            WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\MATTERS\", "EmailOutMatterID", "")
             oApp.ActiveWindow.WindowState = Outlook.OlWindowState.olNormalWindow
             oApp.ActiveWindow.Activate()
         Catch ex As Exception
@@ -198,18 +190,15 @@ Partial Public Class synergytoolsmain
 
     Private Sub btnconverttopdf_Activate(sender As Object, e As EventArgs) Handles btnconverttopdf.Activate
         Dim item As ListItem
-        Dim StrUnused As String
         Dim fi As FileInfo
         Dim StrPdfFile, StrTempFile, StrGuid, StrTempBase As String
         Dim oWord As Word.Application
-        Dim oDoc As Word.Document
 
         If fileviewdocs.SelectedCount = 1 Then
             If MSWordVersion = "2010" Or MSWordVersion = "2013" Or MSWordVersion = "2016" Then
                 ConvertWordDocToPDF()
             End If
         ElseIf fileviewdocs.SelectedCount > 1 AndAlso SelectedDocumentsAreWordOrPDF() Then
-            StrUnused = ""
             For Each item In fileviewdocs.SelectedItems
                 fi = New FileInfo(item.Path)
                 If fi.Extension.ToLower = ".doc" Or fi.Extension.ToLower = ".docx" Or fi.Extension.ToLower = ".rtf" Then
@@ -221,7 +210,7 @@ Partial Public Class synergytoolsmain
                     Try
                         File.Copy(item.Path, StrTempFile)
                         oWord = New Word.Application
-                        oDoc = oWord.Documents.Open(StrTempFile)
+                        oWord.Documents.Open(StrTempFile)
                         oWord.ActiveDocument.SaveAs2(StrPdfFile, Word.WdSaveFormat.wdFormatPDF)
                         oWord.ActiveDocument.Close()
                         oWord.Quit()
@@ -259,11 +248,10 @@ Partial Public Class synergytoolsmain
                 Dim StrTempBase As String = Path.GetTempPath() & "\" & StrGuid
                 StrTempFile = StrTempBase & fi.Extension
                 Dim oWord As Word.Application
-                Dim oDoc As Word.Document
                 Try
                     File.Copy(item.Path, StrTempFile)
                     oWord = New Word.Application
-                    oDoc = oWord.Documents.Open(StrTempFile)
+                    oWord.Documents.Open(StrTempFile)
                     oWord.ActiveDocument.SaveAs2(StrPdfFile, Word.WdSaveFormat.wdFormatPDF)
                     oWord.ActiveDocument.Close()
                     oWord.Quit()
@@ -343,22 +331,19 @@ Partial Public Class synergytoolsmain
         If IntCount > 0 Then
             ToolStripStatusLabel1.Text = "Merging Documents..."
             tmrdelayclearstatus.Enabled = True
-            Dim StrFiles() As String = strarrmyselectedPathfilenames
+            Dim StrFiles() As String = StrSelectedPathFilenames
             fi = New FileInfo(StrFiles(1))
             StrOutputPathFilename = fi.DirectoryName & "\" & StrOutputFilename
             If Not StrOutputPathFilename.ToLower.EndsWith(".pdf") Then StrOutputPathFilename = StrOutputPathFilename & ".pdf"
             StrOutputPathFilename = fi.DirectoryName & "\" & FilenameExistsIncrement(StrOutputPathFilename)
 
-            Dim pdfMerge As O2S.Components.PDF4NET.PDFFile.PDFFile
             Dim StrPdfFiles() As String
             Dim StrTempGuid, StrTempDir As String
             Dim StrCopiedPdf, StrTempPdf As String
             Dim fiSource As FileInfo
             Dim StrTempFile, StrSourcePath As String
             Dim oWord As Word.Application
-            Dim oDoc As Word.Document
             Dim x As Integer
-            Dim pdfMergeAll As O2S.Components.PDF4NET.PDFFile.PDFFile
             Dim StrMergeFiles() As String
 
             If BolConvertNeeded Then
@@ -401,7 +386,7 @@ Partial Public Class synergytoolsmain
                                         StrTempPdf = Path.ChangeExtension(StrTempFile, ".pdf")
                                         StrTempPdf = StrTempDir & "\" & FilenameExistsIncrement(StrTempPdf)
                                         oWord = New Word.Application
-                                        oDoc = oWord.Documents.Open(StrTempFile)
+                                        oWord.Documents.Open(StrTempFile)
                                         oWord.ActiveDocument.SaveAs2(StrTempPdf, Word.WdSaveFormat.wdFormatPDF)
                                         oWord.ActiveDocument.Close()
                                         oWord.Quit()
@@ -431,7 +416,6 @@ Partial Public Class synergytoolsmain
                         End Try
                     End If
                 Next
-                pdfMerge = New O2S.Components.PDF4NET.PDFFile.PDFFile()
                 Try
                     O2S.Components.PDF4NET.PDFFile.PDFFile.MergeFiles(StrOutputPathFilename, StrPdfFiles)
                 Catch ex As Exception
@@ -443,7 +427,6 @@ Partial Public Class synergytoolsmain
                 For x = 0 To IntCount - 1
                     StrMergeFiles(x) = StrFiles(x + 1)
                 Next
-                pdfMergeAll = New O2S.Components.PDF4NET.PDFFile.PDFFile()
                 Try
                     O2S.Components.PDF4NET.PDFFile.PDFFile.MergeFiles(StrOutputPathFilename, StrMergeFiles)
                 Catch ex As Exception
@@ -489,26 +472,26 @@ Partial Public Class synergytoolsmain
     Private Sub fileviewdocs_ItemClick(sender As Object, e As FileViewEventArgs) Handles fileviewdocs.ItemClick
         Dim item As ListItem
         Dim IntIndex As Long
-        If fileviewdocs.SelectedCount = strarrselectedcount + 1 Then
+        If fileviewdocs.SelectedCount = IntSelectedFileCount + 1 Then
             If fileviewdocs.SelectedCount < 255 Then
-                strarrselectedcount = strarrselectedcount + 1
-                strarrmyselectedfilenames(strarrselectedcount) = e.Item.DisplayName
-                strarrmyselectedPathfilenames(strarrselectedcount) = e.Item.Path
+                IntSelectedFileCount = IntSelectedFileCount + 1
+                StrSelectedFilenames(IntSelectedFileCount) = e.Item.DisplayName
+                StrSelectedPathFilenames(IntSelectedFileCount) = e.Item.Path
             End If
         ElseIf fileviewdocs.SelectedCount = 1 Then
-            strarrselectedcount = 1
-            strarrmyselectedfilenames(strarrselectedcount) = e.Item.DisplayName
-            strarrmyselectedPathfilenames(strarrselectedcount) = e.Item.Path
+            IntSelectedFileCount = 1
+            StrSelectedFilenames(IntSelectedFileCount) = e.Item.DisplayName
+            StrSelectedPathFilenames(IntSelectedFileCount) = e.Item.Path
         ElseIf fileviewdocs.SelectedCount > 1 Then
-            strarrselectedcount = fileviewdocs.SelectedCount
+            IntSelectedFileCount = fileviewdocs.SelectedCount
             IntIndex = 1
             For Each item In fileviewdocs.SelectedItems
-                strarrmyselectedfilenames(IntIndex) = item.DisplayName
-                strarrmyselectedPathfilenames(IntIndex) = item.Path
+                StrSelectedFilenames(IntIndex) = item.DisplayName
+                StrSelectedPathFilenames(IntIndex) = item.Path
                 IntIndex = IntIndex + 1
             Next
         Else
-            strarrselectedcount = 0
+            IntSelectedFileCount = 0
         End If
         SetButtonStatus()
     End Sub
@@ -517,7 +500,6 @@ Partial Public Class synergytoolsmain
         Try
             Dim StrSourcePath As String = fileviewdocs.SelectedItems(0).path
             If File.Exists(StrSourcePath) Then
-                Dim fi As New FileInfo(StrSourcePath)
                 If fnewversion Is Nothing Then
                     fnewversion = New NewVersion()
                 End If
@@ -532,9 +514,9 @@ Partial Public Class synergytoolsmain
         End Try
     End Sub
 
-    Public Sub CreateNewVersion(StrTheSourcePathFilename As String, StrThePathFilename As String)
+    Public Sub CreateNewVersion(StrTheSourcePathFilename As String, StrTheFilename As String)
         Try
-            Dim StrNewPathFilename As String = fileviewdocs.CurrentFolder & "\" & StrThePathFilename
+            Dim StrNewPathFilename As String = fileviewdocs.CurrentFolder & "\" & StrTheFilename
             Dim fi As New FileInfo(StrTheSourcePathFilename)
             If Not StrNewPathFilename.EndsWith(fi.Extension) Then
                 StrNewPathFilename = StrNewPathFilename & fi.Extension
@@ -700,18 +682,18 @@ Partial Public Class synergytoolsmain
         Next
     End Sub
 
-    Private Sub DocDate(StrTheArgumentName As String)
-        If StrTheArgumentName <> "" Then
-            If Directory.Exists(StrTheArgumentName) Then
+    Private Sub DocDate(StrThePathFilename As String)
+        If StrThePathFilename <> "" Then
+            If Directory.Exists(StrThePathFilename) Then
                 Dim IntAnswer As Integer = MsgBox("Would you like to RENAME all files in" & vbCrLf & "ALL SUB directories of this folder too?", MsgBoxStyle.YesNo)
                 If IntAnswer = MsgBoxResult.Yes Then
                     BolSubDirectories = True
                 Else
                     BolSubDirectories = False
                 End If
-                loopdirectories(StrTheArgumentName)
+                loopdirectories(StrThePathFilename)
             Else
-                DocDateFile(StrTheArgumentName)
+                DocDateFile(StrThePathFilename)
             End If
         End If
     End Sub
@@ -846,7 +828,6 @@ Partial Public Class synergytoolsmain
             AxWebBrowser1.Navigate("about: Preview not available.")
             Dim StrPdfPath As String = fileviewdocs.SelectedItems(0).path
             If File.Exists(StrPdfPath) Then
-                Dim fi As New FileInfo(StrPdfPath)
                 If fnumberpdfpages Is Nothing Then
                     fnumberpdfpages = New Number_Document_Pages()
                 End If
@@ -861,7 +842,6 @@ Partial Public Class synergytoolsmain
 
     Private Sub SetButtonStatus()
         Dim BolFolder As Boolean
-        Dim IntSelected As Integer
         Dim item As ListItem
         Dim BolOther, BolPdf, BolWord As Boolean
         Dim StrExtension As String
@@ -869,7 +849,6 @@ Partial Public Class synergytoolsmain
         Dim StrSecondFile, StrFirstFile As String
         Try
             btncompare.Enabled = False
-            IntSelected = fileviewdocs.SelectedCount
             BolWord = False
             BolPdf = False
             BolOther = False
@@ -970,8 +949,8 @@ Partial Public Class synergytoolsmain
             End Select
 
             If fileviewdocs.SelectedCount = 2 And BolPlusVersion Then
-                StrSecondFile = strarrmyselectedPathfilenames(2)
-                StrFirstFile = strarrmyselectedPathfilenames(1)
+                StrSecondFile = StrSelectedPathFilenames(2)
+                StrFirstFile = StrSelectedPathFilenames(1)
                 BolBothWord = False
                 If (StrSecondFile.EndsWith(".doc") Or StrSecondFile.EndsWith(".docx")) AndAlso (StrFirstFile.EndsWith(".doc") Or StrFirstFile.EndsWith(".docx")) Then
                     BolBothWord = True
@@ -1104,8 +1083,8 @@ Partial Public Class synergytoolsmain
     Private Sub btncompare_Activate(sender As Object, e As EventArgs) Handles btncompare.Activate
         If fileviewdocs.SelectedCount = 2 Then
             Dim BolBothWord As Boolean
-            Dim StrSecondFile As String = strarrmyselectedPathfilenames(2)
-            Dim StrFirstFile As String = strarrmyselectedPathfilenames(1)
+            Dim StrSecondFile As String = StrSelectedPathFilenames(2)
+            Dim StrFirstFile As String = StrSelectedPathFilenames(1)
             BolBothWord = False
             If (StrSecondFile.EndsWith(".doc") Or StrSecondFile.EndsWith(".docx")) AndAlso (StrFirstFile.EndsWith(".doc") Or StrFirstFile.EndsWith(".docx")) Then
                 BolBothWord = True
@@ -1114,14 +1093,12 @@ Partial Public Class synergytoolsmain
                 Dim oWord As Word.Application
                 Dim oDoc As Word.Document
                 Dim oCompareFile, oOriginalFile, oMissing As Object
-                Dim StrOriginal As String
                 Dim oReadOnly As Object
                 Try
                     oMissing = System.Reflection.Missing.Value
                     oReadOnly = False
                     oCompareFile = StrSecondFile
-                    StrOriginal = StrFirstFile
-                    oOriginalFile = StrOriginal
+                    oOriginalFile = StrFirstFile
                     oWord = New Word.Application
                     oDoc = oWord.Documents.Open(oOriginalFile, oMissing, oReadOnly, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing, oMissing)
                     oDoc.TrackRevisions = True
@@ -1168,7 +1145,7 @@ Partial Public Class synergytoolsmain
 
     Private Sub NotifyIconMain_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIconMain.MouseClick
         ' Mono's NotifyIcon has no private ShowContextMenu, so there the menu is shown directly.
-        If mi Is Nothing Then cmicon.Show(Cursor.Position) Else mi.Invoke(NotifyIconMain, Nothing)
+        If ShowContextMenuMethod Is Nothing Then cmicon.Show(Cursor.Position) Else ShowContextMenuMethod.Invoke(NotifyIconMain, Nothing)
     End Sub
 
     Private Sub NotifyIconMain_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles NotifyIconMain.MouseDoubleClick
