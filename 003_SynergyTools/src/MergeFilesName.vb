@@ -1,8 +1,6 @@
 Public Class MergeFilesName
     Public StrTheSuggestedFilename As String
-    Private StrPrefix As String
     Public MyDocumentsLinkCaller As synergytoolsmain
-    Dim BolKeyPressed As Boolean = False
 
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
         Call ProcessOK()
@@ -12,8 +10,7 @@ Public Class MergeFilesName
         btnok.Enabled = False
         btncancel.Enabled = False
 
-        Dim strfile As String = txtfilename.Text
-        MyDocumentsLinkCaller.MergeAsPDFwithOutputFilename(strfile)
+        MyDocumentsLinkCaller.MergeAsPDFwithOutputFilename(txtfilename.Text)
 
         Me.Close()
     End Sub
@@ -27,7 +24,6 @@ Public Class MergeFilesName
     End Sub
 
     Private Sub txtfilename_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtfilename.KeyUp
-        BolKeyPressed = True
         If e.KeyCode = Keys.Enter Then
             Call ProcessOK()
         End If

@@ -1,6 +1,6 @@
 Public Class MessagePopup
 
-    Private Sub vblmessagebox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MessagePopup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         btnok.Select()
         Me.BringToFront()
         Me.Activate()

@@ -5,9 +5,7 @@
 Public Class NewVersion
     Public StrTheSourcePathFilename As String
     Public StrTheSuggestedFilename As String
-    Private StrPrefix As String
     Public MyDocumentsLinkCaller As synergytoolsmain
-    Private BolKeyPressed As Boolean = False
 
     Private Sub NewVersion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If fnewversion Is Nothing Then
@@ -27,18 +25,13 @@ Public Class NewVersion
         ' Disabled first so neither button can act again before the form closes.
         btnok.Enabled = False
         btncancel.Enabled = False
-        Dim TheFilename As String = txtfilename.Text
-        MyDocumentsLinkCaller.CreateNewVersion(StrTheSourcePathFilename, TheFilename)
+        MyDocumentsLinkCaller.CreateNewVersion(StrTheSourcePathFilename, txtfilename.Text)
         Me.Close()
-        Exit Sub
-
     End Sub
 
     Private Sub txtfilename_KeyUp(sender As Object, e As KeyEventArgs) Handles txtfilename.KeyUp
-        BolKeyPressed = True
         If e.KeyCode = Keys.Enter Then
             ProcessOK()
-            Exit Sub
         End If
     End Sub
 

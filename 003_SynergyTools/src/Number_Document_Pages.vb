@@ -6,8 +6,6 @@ Public Class Number_Document_Pages
     Private BolSettingsExist As Boolean
     Private BolProcessing As Boolean
 
-    Private MyFontStyle As System.Drawing.FontStyle
-
 #End Region
 
     Private Sub Number_Document_Pages_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
@@ -64,7 +62,7 @@ Public Class Number_Document_Pages
     Private Sub SetOrientationAlignment()
         ' Joins the two combo texts, e.g. "Top" and "Center" give "TopCenter". Typed text that
         ' matches no case leaves the preview alignment unchanged.
-        Dim StrCombined As String = CStr(cmborientation.Text & cmbalignment.Text)
+        Dim StrCombined As String = cmborientation.Text & cmbalignment.Text
         Select Case StrCombined
             Case "TopLeft" : lblpreview.TextAlign = Drawing.ContentAlignment.TopLeft
             Case "TopCenter" : lblpreview.TextAlign = Drawing.ContentAlignment.TopCenter
@@ -143,8 +141,6 @@ Public Class Number_Document_Pages
         pbProcessingDocument.Value = 1
         Dim ThePDF As New PDF4NET.PDFDocument(StrTheFile)
 
-        Dim PdfPen As New PDF4NET.Graphics.PDFPen()
-        Dim PDFBrush As New PDF4NET.Graphics.PDFBrush()
         ' Only size and style carry over from the preview. The face is always Helvetica, whatever
         ' cmbfonts holds.
         Dim TheFont As New PDF4NET.Graphics.PDFFont(PDF4NET.Graphics.FontFace.Helvetica, Me.lblpreview.Font.SizeInPoints())
@@ -152,11 +148,11 @@ Public Class Number_Document_Pages
         TheFont.Italic = Me.lblpreview.Font.Italic
         TheFont.Underline = Me.lblpreview.Font.Underline
 
-        Dim dblHorzMarg As Decimal = MargHorz.Value
-        Dim dblVertMarg As Decimal = MargVert.Value
+        Dim decHorzMarg As Decimal = MargHorz.Value
+        Dim decVertMarg As Decimal = MargVert.Value
 
         Dim StrTheText As String
-        Dim iNumber As Double
+        Dim dblNumber As Double
         Dim iTextWidth, iTextHeight, xPos, yPos, iPageWidth, iPageHeight As Integer
         Dim iHorzMarg, iVertMarg As Integer
         'determine the starting position based on orientation and alignment
@@ -171,10 +167,10 @@ Public Class Number_Document_Pages
             pbProcessingDocument.Value = IntPage
             ' The margin is in inches and the page is taken as 8.5 inches wide, so 612 units wide
             ' with a 0.5 margin gives 612 / 8.5 * 0.5 = 36.
-            iHorzMarg = ((iPageWidth / 8.5) * dblHorzMarg)
+            iHorzMarg = ((iPageWidth / 8.5) * decHorzMarg)
             ' The page is taken as 11 inches tall, so 792 units tall with a 0.5 margin gives 792 /
             ' 11 * 0.5 = 36.
-            iVertMarg = ((iPageHeight / 11) * dblVertMarg)
+            iVertMarg = ((iPageHeight / 11) * decVertMarg)
 
             ' A blank starting number stamps only the prefix and suffix.
             If Trim(txtstartingnumber.Text) = "" Then
@@ -182,8 +178,8 @@ Public Class Number_Document_Pages
             Else
                 ' Each page gets the start number plus its offset, so a start of 100 puts 102 on
                 ' page 3. Val reads only the leading number, so "12abc" starts at 12.
-                iNumber = Val(txtstartingnumber.Text) + IntPage - 1
-                StrTheText = iNumber.ToString()
+                dblNumber = Val(txtstartingnumber.Text) + IntPage - 1
+                StrTheText = dblNumber.ToString()
             End If
             StrTheText = txtprefix.Text & StrTheText & txtsuffix.Text
 

@@ -1,13 +1,8 @@
 Imports TD.SandBar
 Imports System.IO
 Imports LogicNP.FileViewControl
-Imports PDFXCviewAxLib
 
 Public Class scans
-
-#Region "Local Variables"
-    Dim oDocument As Object
-#End Region
 
     ''' <summary>
     ''' The returned list is sized to the selection. With nothing selected, scansitems keeps
@@ -36,14 +31,13 @@ Public Class scans
         ' The Name column takes all but 180 pixels of the list width, which leaves room for the
         ' 150-pixel Date Modified column.
         Me.fileviewdocs.CurrentFolder = StrScansPath
-        Dim intwidthx As Int32 = Me.fileviewdocs.Width - 180
-        Me.fileviewdocs.SetColumnWidth("Name", 0, intwidthx)
+        Me.fileviewdocs.SetColumnWidth("Name", 0, Me.fileviewdocs.Width - 180)
         Me.fileviewdocs.SetColumnWidth("Date Modified", 2, 150)
         ' The first file is selected on open, so an empty folder shows no selection.
         If fileviewdocs.ItemCount > 0 Then
             fileviewdocs.Focus()
             fileviewdocs.Select()
-            Dim fileitem As LogicNP.FileViewControl.ListItem = Me.fileviewdocs.Items.Cast(Of Object)()(0)
+            Dim fileitem As LogicNP.FileViewControl.ListItem = Me.fileviewdocs.Items(0)
             fileitem.Selected = True
         End If
     End Sub

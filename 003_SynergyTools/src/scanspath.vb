@@ -47,7 +47,7 @@ Public Class scanspath
         End If
         ' The path is saved under the current user, so each Windows user keeps their own scans
         ' folder.
-        Dim strresult As String = WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", StrValueName, StrPath)
+        WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\Tools\", StrValueName, StrPath)
         Return StrPath
     End Function
 

@@ -89,14 +89,7 @@ Public Class setupsignature
 
     Private Sub setupsignature_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim myStream As IO.FileStream
-        'Params for RegValue call
-        Dim Hive As Microsoft.Win32.RegistryHive = Microsoft.Win32.RegistryHive.CurrentUser
-        Dim KeyName As String = "SOFTWARE\SYNERGY\SIGNATURE\"
-        Dim Key As String = "ImageFile"
-        Dim ReturnInfo As String = ""
-        Dim FilenameandPath As String = ""
-        'Returning string info
-        FilenameandPath = RegValue(Hive, KeyName, Key, ReturnInfo)
+        Dim FilenameandPath As String = RegValue(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\SYNERGY\SIGNATURE\", "ImageFile")
         ' An empty result means no saved signature. A stored path that is missing or unreadable
         ' leaves the picture empty.
         If FilenameandPath <> "" Then

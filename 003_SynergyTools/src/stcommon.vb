@@ -30,8 +30,6 @@ Module stcommon
         Try
             Dim myFi As FileInfo
             myFi = New FileInfo(StrFileToSet)
-            ' 3. Refer to all members of the FileInfo class by using myFi.
-            Dim StrFilename As String = myFi.Name
             myFi.CreationTime = dtNewDate
             myFi.LastWriteTime = dtNewDate
             myFi.Refresh()
@@ -163,35 +161,35 @@ Module stcommon
     ''' </summary>
     Public Function GetMSWordVersion() As String
         Dim wordapp As New Microsoft.Office.Interop.Word.Application
-        Dim MWSWordVresionplainnumber As String
-        Dim msversion2 As String
-        MWSWordVresionplainnumber = wordapp.Version
-        Select Case MWSWordVresionplainnumber
+        Dim StrVersionNumber As String
+        Dim StrVersionName As String
+        StrVersionNumber = wordapp.Version
+        Select Case StrVersionNumber
             Case "7.0"
-                msversion2 = "95"
+                StrVersionName = "95"
             Case "8.0"
-                msversion2 = "97"
+                StrVersionName = "97"
             Case "9.0"
-                msversion2 = "2000"
+                StrVersionName = "2000"
             Case "10.0"
-                msversion2 = "2002"
+                StrVersionName = "2002"
             Case "11.0"
-                msversion2 = "2003"
+                StrVersionName = "2003"
             Case "12.0"
-                msversion2 = "2007"
+                StrVersionName = "2007"
             Case "14.0"
-                msversion2 = "2010"
+                StrVersionName = "2010"
             Case "15.0"
-                msversion2 = "2013"
+                StrVersionName = "2013"
             Case "16.0"
-                msversion2 = "2016"
+                StrVersionName = "2016"
             Case Else
-                msversion2 = "Not able to get"
+                StrVersionName = "Not able to get"
         End Select
         ' Quit ends the Word instance that this call started.
         wordapp.Quit()
         wordapp = Nothing
-        Return msversion2
+        Return StrVersionName
     End Function
     ''' <summary>
     ''' Returns a free file name without its path. Example: C:\a\report.pdf and report (1).pdf both
@@ -202,21 +200,20 @@ Module stcommon
         Dim myFi As New FileInfo(StrPathFilenameToCheck)
         Dim strFilename As String = myFi.Name
         ' The base name keeps every dot but the extension's, so "a.b.txt" gives "a.b (1).txt".
-        Dim strJustFileNameToChangeExtension As String = Path.GetFileNameWithoutExtension(strFilename)
+        Dim strBaseName As String = Path.GetFileNameWithoutExtension(strFilename)
         Dim strExt As String = myFi.Extension
         Dim strPath As String = myFi.DirectoryName
         Dim k As Integer = 0
-        Dim strNewFilename As String = ""
-        Dim StrPathFilenameExists As String = strFilename
+        Dim strNewFilename As String = strFilename
         Dim StrPathFilename As String = StrPathFilenameToCheck
         Do While File.Exists(StrPathFilename) And k < 100
             k = k + 1
-            StrPathFilenameExists = strJustFileNameToChangeExtension & " (" & k.ToString & ")" & strExt
-            StrPathFilename = strPath & "\" & StrPathFilenameExists
+            strNewFilename = strBaseName & " (" & k.ToString & ")" & strExt
+            StrPathFilename = strPath & "\" & strNewFilename
         Loop
         If k < 100 Then
             'found one that doesn't exist so return it with no path
-            Return StrPathFilenameExists
+            Return strNewFilename
         Else
             'Did not find an open one so return no path means error
             Return ""
@@ -238,10 +235,8 @@ Module stcommon
 
     'Returns a Globally Unique Identifier.
     Public Function getGUID() As String
-        Dim myStr As String
         ' The default GUID text has 36 characters, and the braces bring it to 38.
-        myStr = "{" & Guid.NewGuid().ToString() & "}"
-        Return myStr
+        Return "{" & Guid.NewGuid().ToString() & "}"
     End Function
     ''' <summary>
     ''' Deletes only the files directly inside the folder. A file that cannot be deleted is passed
@@ -274,17 +269,16 @@ Module stcommon
     Public Function PathFilenameExistsIncrement(ByVal StrPathFilenameToCheck As String) As String
         Dim myFi As New FileInfo(StrPathFilenameToCheck)
         Dim strFilename As String = myFi.Name
-        Dim strJustFileNameToChangeExtension As String = Path.GetFileNameWithoutExtension(strFilename)
+        Dim strBaseName As String = Path.GetFileNameWithoutExtension(strFilename)
         Dim strExt As String = myFi.Extension
         Dim strPath As String = myFi.DirectoryName
         Dim k As Integer = 0
-        Dim strNewFilename As String = ""
-        Dim StrPathFilenameExists As String = strFilename
+        Dim strNewFilename As String = strFilename
         Dim StrPathFilename As String = StrPathFilenameToCheck
         Do While File.Exists(StrPathFilename) And k < 100
             k = k + 1
-            StrPathFilenameExists = strJustFileNameToChangeExtension & " (" & k.ToString & ")" & strExt
-            StrPathFilename = strPath & "\" & StrPathFilenameExists
+            strNewFilename = strBaseName & " (" & k.ToString & ")" & strExt
+            StrPathFilename = strPath & "\" & strNewFilename
         Loop
         If k < 100 Then
             'found one that doesn't exist so return it with no path
