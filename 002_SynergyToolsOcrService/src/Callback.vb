@@ -1,7 +1,7 @@
 Module Callback
 
-    ''''''//// callback function type
-    Public Delegate Function SampleCallbackDelegate(ByVal nState As Integer, ByVal nLevel As Integer, ByVal Param As Integer) As Integer
+    ' callback function type
+    Public Delegate Function ProgressCallbackDelegate(ByVal nState As Integer, ByVal nLevel As Integer, ByVal Param As Integer) As Integer
 
     Private MaxLevel As Integer
 
@@ -13,14 +13,14 @@ Module Callback
         Dim Integ As Integer
 
         Integ = CInt(Real)
-        If (CDbl(Integ) - Real > 0) Then
+        If (Integ - Real > 0) Then
             SRound = Integ - 1
         Else
             SRound = Integ
         End If
     End Function
 
-    Private Function SampleCallback(ByVal nState As Integer, ByVal nLevel As Integer, ByVal Param As Integer) As Integer
+    Private Function ProgressCallback(ByVal nState As Integer, ByVal nLevel As Integer, ByVal Param As Integer) As Integer
         Dim ck_status As Integer
         Dim Perc As Double, PageNo As Integer, nStep As Integer
         Dim PageStage As String
@@ -31,16 +31,16 @@ Module Callback
         PageStage = ""
 
         Select Case (nState)
-            Case 1
+            Case PXO_CallbackStage.PXOClb_Start
                 MaxLevel = nLevel
-            Case 2
+            Case PXO_CallbackStage.PXOClb_Processing
                 Perc = 0
-                ' Until state 1 sets MaxLevel, Perc stays 0 rather than dividing by zero.
+                ' Until the start stage sets MaxLevel, Perc stays 0 rather than dividing by zero.
                 If (MaxLevel > 0) Then
-                    Perc = CDbl(nLevel) / CDbl(MaxLevel)
+                    Perc = nLevel / MaxLevel
                 End If
                 ' Four levels per page, zero-based. nLevel 6 gives SRound(1.25) = 1, step 2.
-                PageNo = SRound(CDbl(nLevel - 1) / CDbl(4))
+                PageNo = SRound((nLevel - 1) / 4)
                 ' Mod 4 yields 0 for a page's fourth level.
                 nStep = (nLevel Mod 4)
                 Select Case (nStep)
@@ -56,15 +56,13 @@ Module Callback
                 StrStatusMessage = StrSingleDocumentToOCR + " Page " + CStr(PageNo) + " " + PageStage + " " + FormatPercent(Perc, 2)
         End Select
 
-        SampleCallback = ck_status
+        ProgressCallback = ck_status
     End Function
 
     Public Sub SetCallback(ByRef doc As Integer)
-        Dim res As Integer
-
         ' Clears the previous document's total.
         MaxLevel = 0
-        res = OCR_SetCallback(doc, AddressOf SampleCallback, 0)
+        OCR_SetCallback(doc, AddressOf ProgressCallback, 0)
     End Sub
 
 End Module

@@ -1,5 +1,5 @@
 Imports System.Runtime.InteropServices
-Imports O2S.Components.Pdf4net
+Imports O2S.Components.PDF4NET
 Module OcrCommon
     Public StrSingleDocumentToOCR As String
     ''' <summary>
@@ -254,7 +254,7 @@ Module OcrCommon
     Public Declare Function OCR_GetText Lib "ocrtools.dll" (doc As Integer, ByRef options As PXO_Options, ByRef sTextOut As String, PageList As Integer, delim As Integer) As Integer
     Public Declare Function OCR_GetField Lib "ocrtools.dll" (doc As Integer, ByRef options As PXO_Options, ByRef sTextOut As String, ByRef InField As PXO_InputField, Flags As Integer) As Integer
     Public Declare Function OCR_GetFields Lib "ocrtools.dll" (doc As Integer, ByRef options As PXO_Options, ByRef sTextOut As String, InFields As Integer, delim As Integer, Flags As Integer) As Integer
-    Public Declare Function OCR_SetCallback Lib "ocrtools.dll" (doc As Integer, clbfunc As Callback.SampleCallbackDelegate, Param As Integer) As Integer
+    Public Declare Function OCR_SetCallback Lib "ocrtools.dll" (doc As Integer, clbfunc As Callback.ProgressCallbackDelegate, Param As Integer) As Integer
     Public Declare Function OCR_Delete Lib "ocrtools.dll" (ByRef doc As Integer) As Integer
     '/* RasterPage */
 
@@ -391,17 +391,14 @@ Module OcrCommon
         options = Nothing
         options.blackList = VarPtrAny(blist)
         options.whiteList = VarPtrAny(Wlist)
-        options.ImageFlags = OCR_ImageProcessingFlags.OCR_Image_Autorotate
-        options.ImageFlags = 0
         options.lang = PXO_Language.PXO_English
         options.raster_dpi = 300
         options.RegionMode = OCR_RegionMode.OCR_Auto
         options.DataPath = VarPtrAny(dpath)
         options.accMode = 0
 
-        ' Only this last assignment reaches the engine. A value And itself is the same value, so
-        ' ImageFlags ends up as 8 (SuppressOutput), with no autorotate bit.
-        options.ImageFlags = OCR_ImageProcessingFlags.OCR_Image_SuppressOutput And OCR_ImageProcessingFlags.OCR_Image_SuppressOutput
+        ' ImageFlags is 8 (SuppressOutput), with no autorotate bit.
+        options.ImageFlags = OCR_ImageProcessingFlags.OCR_Image_SuppressOutput
 
         Rcode = OCR_MakeSearchable(doc, options, 0)
         FreePinnedStrings()
@@ -426,12 +423,12 @@ Module OcrCommon
         ' Lets try replacing the original file with the one with the OCR text
         If IO.File.Exists(TempPathFilename & "~") Then
             If (IO.File.Exists(StrThePathFilename) = True) Then
-                Dim docModificationTime1 As DateTime
+                Dim docModificationTimeNow As DateTime
                 Dim FileInfo As New System.IO.FileInfo(StrThePathFilename)
-                docModificationTime1 = FileInfo.LastWriteTime
+                docModificationTimeNow = FileInfo.LastWriteTime
                 FileInfo = Nothing
                 'Here we check if te doc being ocr'd has changed
-                If (docModificationTime = docModificationTime1) Then
+                If (docModificationTime = docModificationTimeNow) Then
                     ' Now we try to merge the searchable text with the original document. If it works then we will replace the original
                     ' if not then we abort leaving the original doc in fact
                     Dim PageCount As Integer
@@ -499,11 +496,11 @@ Module OcrCommon
                             LogMessage("Replacing Original " & StrThePathFilename & " with " & TempPathFilename & "~")
                             IO.File.Move(TempPathFilename & "~", StrThePathFilename)
                             ' Now try to preserve the original and last write time of the user doc
-                            Dim FileInfo1 As New System.IO.FileInfo(StrThePathFilename)
-                            FileInfo1.CreationTime = docCreationTime
-                            FileInfo1.LastWriteTime = docModificationTime
-                            FileInfo1.Refresh()
-                            FileInfo1 = Nothing
+                            Dim ReplacedFileInfo As New System.IO.FileInfo(StrThePathFilename)
+                            ReplacedFileInfo.CreationTime = docCreationTime
+                            ReplacedFileInfo.LastWriteTime = docModificationTime
+                            ReplacedFileInfo.Refresh()
+                            ReplacedFileInfo = Nothing
                         Else
                             LogMessage("Original " & StrThePathFilename & " Still Exists, unable to replace.")
                         End If
@@ -606,12 +603,12 @@ Module OcrCommon
         ' Lets try replacing the original file with the one with the OCR text
         If IO.File.Exists(TempPathFilename & "~") Then
             If (IO.File.Exists(StrThePathFilename) = True) Then
-                Dim docModificationTime1 As DateTime
+                Dim docModificationTimeNow As DateTime
                 Dim FileInfo As New System.IO.FileInfo(StrThePathFilename)
-                docModificationTime1 = FileInfo.LastWriteTime
+                docModificationTimeNow = FileInfo.LastWriteTime
                 FileInfo = Nothing
                 'Here we check if te doc being ocr'd has changed
-                If (docModificationTime = docModificationTime1) Then
+                If (docModificationTime = docModificationTimeNow) Then
                     ' A delete or move failure lands in the Catch and is reported as the document
                     ' being in use.
                     Try
@@ -619,11 +616,11 @@ Module OcrCommon
                         If (IO.File.Exists(StrThePathFilename) = False) Then
                             IO.File.Move(TempPathFilename & "~", StrThePathFilename)
                             ' Now try to preserve the original and last write time of the user doc
-                            Dim FileInfo1 As New System.IO.FileInfo(StrThePathFilename)
-                            FileInfo1.CreationTime = docCreationTime
-                            FileInfo1.LastWriteTime = docModificationTime
-                            FileInfo1.Refresh()
-                            FileInfo1 = Nothing
+                            Dim ReplacedFileInfo As New System.IO.FileInfo(StrThePathFilename)
+                            ReplacedFileInfo.CreationTime = docCreationTime
+                            ReplacedFileInfo.LastWriteTime = docModificationTime
+                            ReplacedFileInfo.Refresh()
+                            ReplacedFileInfo = Nothing
                         End If
 
                     Catch ex As Exception
@@ -652,24 +649,24 @@ Module OcrCommon
     ''' True.
     ''' </summary>
     Public Function PDFIsEditable(ByVal StrPathFilename As String) As Boolean
-        Dim LocalDlg As New DebenuPDFLibraryLite1114.PDFLibrary
+        Dim PdfLibrary As New DebenuPDFLibraryLite1114.PDFLibrary
         Dim bResult As Boolean = True
 
         Try
-            LocalDlg.LoadFromFile(StrPathFilename, "")
+            PdfLibrary.LoadFromFile(StrPathFilename, "")
 
-            Dim nFontID As Integer = LocalDlg.HasFontResources()
+            Dim nFontID As Integer = PdfLibrary.HasFontResources()
             If nFontID = 0 Then
                 Dim retcode As Long
                 ' Any nonzero result from SecurityInfo(0) makes the result False.
-                retcode = LocalDlg.SecurityInfo(0) ' Can Edit Document content
+                retcode = PdfLibrary.SecurityInfo(0) ' Can Edit Document content
                 If retcode <> 0 Then 'Can't edit document
 
                     bResult = False
                 Else
                     ' Only the value 5 from SecurityInfo(4) makes the result False; other values
                     ' leave it True.
-                    retcode = LocalDlg.SecurityInfo(4) ' Can Extract content
+                    retcode = PdfLibrary.SecurityInfo(4) ' Can Extract content
                     If retcode = 5 Then 'Can't edit document
                         bResult = False
                     End If
@@ -683,7 +680,7 @@ Module OcrCommon
         Catch ex As Exception
             bResult = False
         Finally
-            LocalDlg = Nothing
+            PdfLibrary = Nothing
         End Try
         Return bResult
     End Function
@@ -692,21 +689,21 @@ Module OcrCommon
     ''' result.
     ''' </summary>
     Public Function PDFIsNumberable(ByVal StrPathFilename As String) As Boolean
-        Dim LocalDlg As New DebenuPDFLibraryLite1114.PDFLibrary
+        Dim PdfLibrary As New DebenuPDFLibraryLite1114.PDFLibrary
         Dim bResult As Boolean = True
 
         Try
-            LocalDlg.LoadFromFile(StrPathFilename, "")
+            PdfLibrary.LoadFromFile(StrPathFilename, "")
 
-            Dim nFontID As Integer = LocalDlg.HasFontResources()
+            Dim nFontID As Integer = PdfLibrary.HasFontResources()
 
             Dim retcode As Long
-            retcode = LocalDlg.SecurityInfo(0) ' Can Edit Document content
+            retcode = PdfLibrary.SecurityInfo(0) ' Can Edit Document content
             If retcode <> 0 Then 'Can't edit document
 
                 bResult = False
             Else
-                retcode = LocalDlg.SecurityInfo(4) ' Can Extract content
+                retcode = PdfLibrary.SecurityInfo(4) ' Can Extract content
                 If retcode = 5 Then 'Can't edit document
                     bResult = False
                 End If
@@ -716,7 +713,7 @@ Module OcrCommon
         Catch ex As Exception
             bResult = False
         Finally
-            LocalDlg = Nothing
+            PdfLibrary = Nothing
         End Try
         Return bResult
     End Function
@@ -724,18 +721,18 @@ Module OcrCommon
     ''' <summary>
     ''' Returns -1 when the file cannot be loaded or read; exceptions are not passed on.
     ''' </summary>
-    Public Function PDFPageCount(ByVal StrthelocalPathFilename As String) As Integer
-        Dim LocalDlg As New DebenuPDFLibraryLite1114.PDFLibrary
-        Dim tpc As Integer = -1
+    Public Function PDFPageCount(ByVal StrPathFilename As String) As Integer
+        Dim PdfLibrary As New DebenuPDFLibraryLite1114.PDFLibrary
+        Dim IntPageCount As Integer = -1
         Try
 
-            LocalDlg.LoadFromFile(StrthelocalPathFilename, "")
-            tpc = LocalDlg.PageCount
+            PdfLibrary.LoadFromFile(StrPathFilename, "")
+            IntPageCount = PdfLibrary.PageCount
         Catch ex As Exception
         Finally
-            LocalDlg = Nothing
+            PdfLibrary = Nothing
         End Try
-        Return tpc
+        Return IntPageCount
     End Function
 
     ''' <summary>

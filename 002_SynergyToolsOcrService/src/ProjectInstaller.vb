@@ -81,8 +81,6 @@ Imports System.Security.Permissions
         ' controller will look for a different service.
         controller.ServiceName = "Synergy Tools Ocr Service"
 
-        Dim controllerStatus As String = controller.Status.ToString
-
         ' Start only from Stopped, and leave running or pending states alone. A start failure
         ' shows a message and does not fail the install.
         If controller.Status.Equals(ServiceControllerStatus.Stopped) Then
@@ -103,8 +101,6 @@ Imports System.Security.Permissions
         Try
             controller.MachineName = "."
             controller.ServiceName = "Synergy Tools Ocr Service"
-
-            Dim controllerStatus As String = controller.Status.ToString
 
             If controller.Status.Equals(ServiceControllerStatus.Running) Then
                 Try

@@ -89,7 +89,7 @@ Public Class Service1
 
 
 
-    Private Sub tmrProcessPdfForOcr_Elapsed_1(sender As System.Object, e As System.Timers.ElapsedEventArgs) Handles tmrProcessPdfForOcr.Elapsed
+    Private Sub tmrProcessPdfForOcr_Elapsed(sender As System.Object, e As System.Timers.ElapsedEventArgs) Handles tmrProcessPdfForOcr.Elapsed
 
         OcrCommon.LogMessage("tmrProcessPdfForOcr_Elapsed")
 
@@ -123,30 +123,27 @@ Public Class Service1
                         ' There is one document path per line. ReadLine returns Nothing at end of
                         ' file, which ends the loop. A read error skips that line.
                         Do
-                            Dim read = False
+                            Dim BolNoLine = False
 
                             Try
                                 StrStocrFileName = FileStr.ReadLine()
                             Catch ex As Exception
-                                read = True
+                                BolNoLine = True
                                 OcrCommon.LogMessage(ex.Message)
                             End Try
 
                             If StrStocrFileName Is Nothing Then
-                                read = True
+                                BolNoLine = True
                             End If
 
-                            If read = False Then
-                                Dim docfile = StrStocrFileName
-                                StrStocrResult = ""
-
-                                OcrCommon.LogMessage("Processing " & docfile & " for ocr")
+                            If BolNoLine = False Then
+                                OcrCommon.LogMessage("Processing " & StrStocrFileName & " for ocr")
 
                                 ' OCR runs synchronously, so one long document holds the flag for the
                                 ' whole pass.
-                                StrStocrResult = OcrCommon.OCRDocument(docfile)
+                                StrStocrResult = OcrCommon.OCRDocument(StrStocrFileName)
 
-                                OcrCommon.LogMessage("Done Processing " & docfile & " for ocr.  Result=" & StrStocrResult)
+                                OcrCommon.LogMessage("Done Processing " & StrStocrFileName & " for ocr.  Result=" & StrStocrResult)
 
                             End If
                         Loop While StrStocrFileName IsNot Nothing

@@ -56,7 +56,7 @@ Public Class OcrQueueTests
     Private Shared Sub Tick(Optional svc As Synergy_Tools_Ocr_Service.Service1 = Nothing)
         If svc Is Nothing Then svc = New Synergy_Tools_Ocr_Service.Service1()
         svc.tmrProcessPdfForOcr.Enabled = False
-        GetType(Synergy_Tools_Ocr_Service.Service1).GetMethod("tmrProcessPdfForOcr_Elapsed_1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(svc, New Object() {Nothing, Nothing})
+        GetType(Synergy_Tools_Ocr_Service.Service1).GetMethod("tmrProcessPdfForOcr_Elapsed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(svc, New Object() {Nothing, Nothing})
     End Sub
 
     Private Sub AssertSearchable(pdf As String, word As String)
