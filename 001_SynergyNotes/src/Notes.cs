@@ -18,12 +18,11 @@ namespace Synergy_Notes
         private void notes_Load(object sender, EventArgs e)
         {
             string[] StrArgs = Environment.GetCommandLineArgs();
-            // UBound above zero means a path followed the executable; only its folder is used.
-            if (Information.UBound(StrArgs, 1) > 0) // get the 1st parameter
+            // A second argument means a path followed the executable; only its folder is used.
+            if (StrArgs.Length > 1) // get the 1st parameter
             {
                 var f = new FileInfo(StrArgs[1]);
                 StrCurrentFolder = f.DirectoryName;
-                f = null;
             }
 
             if (!string.IsNullOrEmpty(StrCurrentFolder))
@@ -43,11 +42,10 @@ namespace Synergy_Notes
 
         private void btnpostnewnote_Click(object sender, EventArgs e)
         {
-            var envWriteFile = StrNotesPathFilename;
             // Each post rewrites the whole file: a header line of date, time and login name, the
             // new note, a blank line, then the text of the previous-notes box. Unsaved edits in
             // that box are written too. Example: "Mar 05, 2024 02:07 PM jdoe".
-            File.WriteAllText(envWriteFile, Strings.Format(DateAndTime.Now, "MMM dd, yyyy hh:mm tt ") + Environment.UserName + "\r\n" + txtnewnote.Text + "\r\n\r\n" + txtpreviousnotes.Text);
+            File.WriteAllText(StrNotesPathFilename, Strings.Format(DateAndTime.Now, "MMM dd, yyyy hh:mm tt ") + Environment.UserName + "\r\n" + txtnewnote.Text + "\r\n\r\n" + txtpreviousnotes.Text);
             txtnewnote.Text = "";
             // Reloading from disk shows exactly what was saved.
             txtpreviousnotes.Text = File.ReadAllText(StrNotesPathFilename);
