@@ -17,6 +17,9 @@ Partial Public Class synergytoolsmain
 
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
         BolClosing = True
+        ' Under Mono the tray icons are taken out here, on the UI thread: at End its finalizer thread would wait on X for ever.
+        NotifyIconMain.Visible = False
+        NotifyIcon1.Visible = False
         End
     End Sub
 
@@ -1171,6 +1174,9 @@ Partial Public Class synergytoolsmain
 
     Private Sub cmexit_Click(sender As Object, e As EventArgs) Handles cmexit.Click
         BolClosing = True
+        ' Under Mono the tray icons are taken out here, on the UI thread: at End its finalizer thread would wait on X for ever.
+        NotifyIconMain.Visible = False
+        NotifyIcon1.Visible = False
         End
     End Sub
 
